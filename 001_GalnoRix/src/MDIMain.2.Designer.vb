@@ -1,0 +1,53 @@
+Partial Class MDIMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuExcelStart As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuExcelKonfig As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsslblUSBRed As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsslblUSB As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsslblUSBGreen As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK6 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK6Icon As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK1Icon As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK2Icon As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK3Icon As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK4Icon As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK5 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblK5Icon As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblInputPorts As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblZwischen As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnuProzessor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSpeech As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSpeechKanal1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSpeechKanal2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSpeechKanal3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSpeechKanal4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSpeechKanal5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSpeechKanal6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClbKanal1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClbKanal2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClbKanal3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClbKanal4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClbKanal5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClbKanal6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileKanal1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileKanal2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileKanal3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileKanal4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileKanal5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileKanal6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileKonfig As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrennlinieFileOutput As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDrehzahlmesser As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSensor1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSensor2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrennlinieDZ As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuDrehzahlKonfig As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+End Class

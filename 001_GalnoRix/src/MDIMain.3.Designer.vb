@@ -1,0 +1,57 @@
+Partial Class MDIMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents mnuUSBverbinden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHilfe1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrennlinieHelp2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuCNC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReferenz As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZeroOnCaptureK1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZeroOnCaptureK2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZeroOnCaptureK3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZeroOnCaptureK4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZeroOnCaptureK5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZeroOnCaptureK6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMach3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblProgressbar1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblProgressbar2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblProgressbar4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblProgressbar5 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblProgressbar6 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblProgressbar3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnuTrennlinieDB As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuDisplayBedienfeld As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVirtualInterface As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExcellon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuKreismuster As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLinearesMuster As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuKegelberechnung As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrennlinieCK As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuMidpointFinder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCircleCenterFinder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOberschlitten As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAutoCapture As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTrennlinieBT As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuOnScreenKeyboard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCSVImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuIO As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCamera As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuSerialPort As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuVirtualDisplay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVD1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVD2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVD3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVD4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVD5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVD6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuVDKonfig As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents OpenTSMItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InitilizeTSMItem As System.Windows.Forms.ToolStripMenuItem
+End Class

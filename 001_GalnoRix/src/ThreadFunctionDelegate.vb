@@ -1,0 +1,4 @@
+''' <summary>
+''' Compendium Worker Thread
+''' </summary>
+Public Delegate Sub ThreadFunctionDelegate()

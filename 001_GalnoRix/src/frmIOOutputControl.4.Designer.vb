@@ -1,0 +1,4 @@
+Partial Class frmIOOutputControl
+    Inherits System.Windows.Forms.Form
+
+End Class
