@@ -7,7 +7,6 @@ Partial Class MDIMain
     Inherits System.Windows.Forms.Form
     'Namespace in dem Inhalte eingebettet sind die von Wifi abhängen
 
-    Private Delegate Sub dlgOpenCameraForm() 'Deklarieren eines Delegates f. Invokation vom CameraEvent Handler
     Public Delegate Sub dlgInvokebln(ByVal Enabled As Boolean)
 
     Public Sub mnuEnableShortCuts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEnableShortCuts.Click

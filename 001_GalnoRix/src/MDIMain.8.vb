@@ -1,0 +1,60 @@
+Partial Class MDIMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Sets up what the start and the poll loop read and nothing else sets: the shared memory for
+    ''' Mach3, the shortcut table, the status strip names and pictures, the re-initialisation
+    ''' triggers, the device constants, the network properties and the language.
+    ''' </summary>
+    Private Sub Form_Initialisieren()
+        Initlanguage(CShort(Sprachindex))
+
+        ' 1..6 Kanaltext, 7..8 Drehzahltext, 9..14 Capture-Status, 15..20 Befehlsbyte je Kanal
+        MemoryShare1 = New clsMemMap("GalnoRixKanal1", 256)
+        MemoryShare2 = New clsMemMap("GalnoRixKanal2", 256)
+        MemoryShare3 = New clsMemMap("GalnoRixKanal3", 256)
+        MemoryShare4 = New clsMemMap("GalnoRixKanal4", 256)
+        MemoryShare5 = New clsMemMap("GalnoRixKanal5", 256)
+        MemoryShare6 = New clsMemMap("GalnoRixKanal6", 256)
+        MemoryShare7 = New clsMemMap("GalnoRixDrehzahl1", 256)
+        MemoryShare8 = New clsMemMap("GalnoRixDrehzahl2", 256)
+        MemoryShare9 = New clsMemMap("GalnoRixCapture1", 4)
+        MemoryShare10 = New clsMemMap("GalnoRixCapture2", 4)
+        MemoryShare11 = New clsMemMap("GalnoRixCapture3", 4)
+        MemoryShare12 = New clsMemMap("GalnoRixCapture4", 4)
+        MemoryShare13 = New clsMemMap("GalnoRixCapture5", 4)
+        MemoryShare14 = New clsMemMap("GalnoRixCapture6", 4)
+        MemoryShare15 = New clsMemMap("GalnoRixBefehl1", 4)
+        MemoryShare16 = New clsMemMap("GalnoRixBefehl2", 4)
+        MemoryShare17 = New clsMemMap("GalnoRixBefehl3", 4)
+        MemoryShare18 = New clsMemMap("GalnoRixBefehl4", 4)
+        MemoryShare19 = New clsMemMap("GalnoRixBefehl5", 4)
+        MemoryShare20 = New clsMemMap("GalnoRixBefehl6", 4)
+
+        ' Eintrag 0 bleibt leer, 1..46 sind die Tastenkürzel (ShortCut.vb: Tag / 10 und 40 + Kanal)
+        NumberOfShortCuts = 46
+        ReDim UserShortCuts(NumberOfShortCuts)
+        For i As Integer = 0 To NumberOfShortCuts
+            ReDim UserShortCuts(i).SCKeys(255)
+        Next
+
+        For Kanal As Integer = 1 To 6
+            strProgressbarName(Kanal) = "lblProgressbar" & Kanal.ToString
+        Next
+        For i As Integer = 0 To 3
+            WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
+        Next
+
+        InitTrigger = 20
+        InitTriggerUp = 20
+        DisconnectDauer = 10000000                                  ' 1 s in Ticks
+        ConstantDisconnection = 10
+        ConstantZero = 10
+
+        WifiSamplePause = WifiSamplePauseGetRegistry()
+        If WifiSamplePause = 255 Then WifiSamplePause = 15         ' kein gültiger Wert gespeichert
+
+        MyNetworkProperties = My.Forms.frmWiFiSettings.GetNetworkProperties()
+    End Sub
+
+End Class

@@ -1,0 +1,19 @@
+''' <summary>
+''' Borderless window inside MDIMain's client area; MDIMain shows it at start and keeps it
+''' centred when it is resized (MDIMain.3 and .4).
+''' </summary>
+Friend Class frmBackground
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        Me.FormBorderStyle = FormBorderStyle.None
+        Me.ShowInTaskbar = False
+        Me.StartPosition = FormStartPosition.Manual
+        Me.Size = New Size(400, 200)
+    End Sub
+
+    Private Sub frmBackground_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Me.MdiParent = MDIMain
+    End Sub
+
+End Class

@@ -1,0 +1,256 @@
+Option Strict On
+Imports System.Collections.Generic
+Imports System.Globalization
+Imports System.IO
+
+''' <summary>
+''' Stands in for Microchip's MPUSB driver (mpusbapi.dll) together with the measuring device at
+''' its end, as the program's module USB calls them. The device answers the requests of
+''' device-protocol.md from a plain text file that the user writes: the path in the environment
+''' variable GALNORIX_DEVICE, by default galnorix-device.txt in the home folder. The file is read
+''' again when it changes; without it no device is attached (unplugged), so the open fails.
+'''
+''' File format, one entry a line, "#" starts a comment:
+'''   firmware 3.75                  major.minor (default 3.75, the current poll)
+'''   serial 1 2 3 4 5 6 7           the seven serial number bytes (default zeros)
+'''   1 A 12.34 mm                   channel 1..6, type A or B, reading, unit mm or inch,
+'''   2 B -1.2345 inch pressed       and "pressed" while its capture button is down
+''' A channel without a line is not connected.
+''' </summary>
+Public Module MPUSBAPI
+
+    Public Const MP_WRITE As Integer = 0
+    Public Const MP_READ As Integer = 1
+    Private Const VID_PID As String = "vid_04d8&pid_000c"
+
+    Private ReadOnly Sperre As New Object
+    Private Geladen As Date = Date.MinValue          ' write time of the file last read
+    Private UsbAus As Boolean                        ' set by request AA until the file changes
+    Private ReadOnly Offen As New List(Of Integer)
+    Private NaechsterHandle As Integer
+    Private Antwort As Byte()                        ' reply waiting on the IN pipe
+
+    ' Contents of the device file.
+    Private Major, Minor As Byte
+    Private ReadOnly Serie(6) As Byte
+    Private ReadOnly Typ(6) As Char
+    Private ReadOnly Wert(6) As Double
+    Private ReadOnly Inch(6) As Boolean
+    Private ReadOnly Taste(6) As Boolean
+
+    ' Device state set by requests.
+    Private Skip As Byte
+    Private WifiAn As Boolean
+
+    Private Function Datei() As String
+        Dim Pfad As String = Environment.GetEnvironmentVariable("GALNORIX_DEVICE")
+        If String.IsNullOrEmpty(Pfad) Then Pfad = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "galnorix-device.txt")
+        Return Pfad
+    End Function
+
+    ''' <summary>Reads the file when it is new or changed; True while the device is attached.</summary>
+    Private Function Angeschlossen() As Boolean
+        Dim Pfad As String = Datei()
+        If Not File.Exists(Pfad) Then
+            Geladen = Date.MinValue
+            Offen.Clear()
+            Return False
+        End If
+        Dim Zeit As Date = File.GetLastWriteTimeUtc(Pfad)
+        If Zeit <> Geladen Then
+            Dim Zeilen() As String
+            Try
+                Zeilen = File.ReadAllLines(Pfad)
+            Catch ex As IOException
+                Return Not UsbAus                    ' still being written: keep the last contents
+            End Try
+            Major = 3 : Minor = 75
+            Array.Clear(Serie, 0, 7) : Array.Clear(Typ, 0, 7) : Array.Clear(Taste, 0, 7)
+            For Each Zeile As String In Zeilen
+                Dim t() As String = Zeile.Split("#"c)(0).Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+                Dim K As Integer
+                If t.Length = 0 Then Continue For
+                Try
+                    If t(0).ToLowerInvariant() = "firmware" Then
+                        Dim v() As String = t(1).Split("."c)
+                        Major = Byte.Parse(v(0)) : Minor = Byte.Parse(v(1))
+                    ElseIf t(0).ToLowerInvariant() = "serial" Then
+                        For i As Integer = 0 To 6
+                            Serie(i) = Byte.Parse(t(i + 1))
+                        Next
+                    ElseIf Integer.TryParse(t(0), K) AndAlso K >= 1 AndAlso K <= 6 AndAlso t.Length >= 4 Then
+                        Typ(K) = Char.ToUpperInvariant(t(1)(0))
+                        Wert(K) = Double.Parse(t(2), CultureInfo.InvariantCulture)
+                        Inch(K) = t(3).ToLowerInvariant() = "inch"
+                        Taste(K) = t.Length > 4 AndAlso t(4).ToLowerInvariant() = "pressed"
+                    End If
+                Catch ex As Exception                    ' a line that does not parse is left out
+                End Try
+            Next
+            Geladen = Zeit
+            UsbAus = False
+        End If
+        If UsbAus Then Offen.Clear()
+        Return Not UsbAus
+    End Function
+
+    Private Function Da(ByVal K As Integer) As Boolean
+        Return Typ(K) = "A"c Or Typ(K) = "B"c
+    End Function
+
+    ''' <summary>The lowest n bits of x in reverse order.</summary>
+    Private Function Umkehren(ByVal x As Long, ByVal n As Integer) As Long
+        Dim r As Long
+        For i As Integer = 0 To n - 1
+            r = (r << 1) Or ((x >> i) And 1)
+        Next
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' The eight bytes g0..g7 of a channel in the data reply. Type A: g3..g5 hold T bit-reversed,
+    ''' T23 = 1 with the count inverted for a positive reading, T23 = 0 with the count for a
+    ''' negative one, 1.27/1024 mm or 0.05/1024 inch a count. Type B: g4..g7 hold T bit-reversed,
+    ''' T26 mm, T25 half a thousandth, T24 minus, T23..0 six BCD digits (mm/100 or inch/1000).
+    ''' Bit 0 of g7 (T31 for B) marks fresh data.
+    ''' </summary>
+    Private Function Gruppe(ByVal K As Integer) As Byte()
+        Dim g(7) As Byte
+        Dim T, V As Long
+        If Typ(K) = "A"c Then
+            Dim n As Long = CLng(Math.Round(Wert(K) * 1024 / If(Inch(K), 0.05, 1.27)))
+            T = If(n >= 0, &H800000L Or (Not n And &H7FFFFFL), -n And &H7FFFFFL)
+            V = Umkehren(T, 24)
+            g(3) = CByte(V >> 16) : g(4) = CByte((V >> 8) And &HFF) : g(5) = CByte(V And &HFF)
+        ElseIf Typ(K) = "B"c Then
+            Dim n As Long = CLng(Math.Round(Math.Abs(Wert(K)) * If(Inch(K), 2000, 100)))
+            If Inch(K) Then T = (n Mod 2) << 25 : n \= 2 Else T = 1L << 26
+            If Wert(K) < 0 Then T = T Or (1L << 24)
+            For i As Integer = 0 To 5
+                T = T Or ((n Mod 10) << (4 * i)) : n \= 10
+            Next
+            V = Umkehren(T, 32)
+            g(4) = CByte(V >> 24) : g(5) = CByte((V >> 16) And &HFF) : g(6) = CByte((V >> 8) And &HFF) : g(7) = CByte(V And &HFF)
+        End If
+        If Da(K) Then g(7) = g(7) Or CByte(1)
+        Return g
+    End Function
+
+    ''' <summary>The device's reply to one request, Nothing where it sends none.</summary>
+    Private Function Anfrage(ByVal d() As Byte) As Byte()
+        Dim r As New List(Of Byte) From {d(0), 0}
+        Select Case d(0)
+            Case &H0
+                r.AddRange({Minor, Major})
+            Case &H2
+                r.AddRange(Serie)
+            Case &H46, &H48
+                For K As Integer = 1 To 6
+                    If d(0) = &H46 Then
+                        r.Add(CByte(If(Typ(K) = "A"c, 24, If(Typ(K) = "B"c, 32, 255))))
+                    Else
+                        r.Add(CByte(If(Typ(K) = "A"c, 48, If(Typ(K) = "B"c, 28, 0))))
+                    End If
+                Next
+                If d(0) = &H46 Then r.Add(6)
+            Case &H81
+                r.Add(CByte(If(WifiAn, &HAA, 0)))
+            Case &H82, &H83
+                WifiAn = d(0) = &H82
+                r.Add(d(0))
+            Case &H51
+                r.Add(Skip)
+            Case &H52
+                Skip = d(2)
+                r.RemoveAt(1)
+            Case &H47, &H50, &H76
+                r.RemoveAt(1)
+            Case &HFF
+                Skip = 0
+                r.RemoveAt(1)
+            Case &HAA
+                UsbAus = True
+                Return Nothing
+            Case &H75, &H91
+                Dim Cap As Integer = &HFF
+                For K As Integer = 1 To 6
+                    If Da(K) And Taste(K) Then Cap = Cap And Not (1 << (K - 1))
+                Next
+                r.Add(CByte(Cap))
+                r.AddRange(New Byte(9) {})                       ' speed capture start/end, S1, S2: no tachometer
+                For K As Integer = 1 To 6
+                    r.Add(CByte(If(Da(K), 1, 0)))                ' channel read (triggered)
+                Next
+            Case &H77
+                Dim g(6)() As Byte
+                For K As Integer = 1 To 6
+                    g(K) = Gruppe(K)
+                Next
+                For K As Integer = 1 To 6
+                    If Major >= 3 Then r.AddRange(g(K)) Else r.AddRange(New ArraySegment(Of Byte)(g(K), 0, 6))
+                Next
+                If Major < 3 Then
+                    For K As Integer = 1 To 6
+                        r.AddRange(New ArraySegment(Of Byte)(g(K), 4, 4))
+                    Next
+                End If
+            Case Else
+                Return Nothing
+        End Select
+        Return r.ToArray()
+    End Function
+
+    Public Function MPUSBGetDeviceCount(ByVal pVID_PID As String) As Integer
+        SyncLock Sperre
+            Return If(Angeschlossen() AndAlso String.Equals(pVID_PID, VID_PID, StringComparison.OrdinalIgnoreCase), 1, 0)
+        End SyncLock
+    End Function
+
+    ''' <summary>A pipe handle of the attached device, -1 (INVALID_HANDLE_VALUE) if there is none.</summary>
+    Public Function MPUSBOpen(ByVal instance As Integer, ByVal pVID_PID As String, ByVal pEP As String, ByVal dwDir As Integer, ByVal dwReserved As Integer) As Integer
+        If instance <> 0 OrElse MPUSBGetDeviceCount(pVID_PID) = 0 Then Return -1
+        SyncLock Sperre
+            NaechsterHandle += 1
+            Offen.Add(NaechsterHandle)
+            Return NaechsterHandle
+        End SyncLock
+    End Function
+
+    Public Function MPUSBClose(ByVal handle As Integer) As Integer
+        SyncLock Sperre
+            Return If(Offen.Remove(handle), 1, 0)
+        End SyncLock
+    End Function
+
+    ''' <summary>Hands a request to the device; 1 on success, 0 when the handle or device is gone.</summary>
+    Public Function MPUSBWrite(ByVal handle As Integer, ByVal pData() As Byte, ByVal dwLen As Integer, ByRef pLength As Integer, ByVal dwMilliseconds As Integer) As Integer
+        SyncLock Sperre
+            pLength = 0
+            If Not Angeschlossen() OrElse Not Offen.Contains(handle) OrElse dwLen < 1 Then Return 0
+            Dim d(Math.Max(dwLen, 3) - 1) As Byte
+            Array.Copy(pData, d, dwLen)
+            Antwort = Anfrage(d)
+            pLength = dwLen
+            Return 1
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Takes up to dwLen bytes of the waiting reply into pData; without a reply it waits
+    ''' dwMilliseconds and fails (0), as the driver does on a timeout.
+    ''' </summary>
+    Public Function MPUSBRead(ByVal handle As Integer, ByVal pData() As Byte, ByVal dwLen As Integer, ByRef pLength As Integer, ByVal dwMilliseconds As Integer) As Integer
+        pLength = 0
+        SyncLock Sperre
+            If Angeschlossen() AndAlso Offen.Contains(handle) AndAlso Antwort IsNot Nothing Then
+                pLength = Math.Min(dwLen, Antwort.Length)
+                Array.Copy(Antwort, pData, pLength)
+                Antwort = Nothing
+                Return 1
+            End If
+        End SyncLock
+        Threading.Thread.Sleep(dwMilliseconds)
+        Return 0
+    End Function
+
+End Module
