@@ -1,6 +1,34 @@
 Partial Class MDIMain
     Inherits System.Windows.Forms.Form
 
+    Private LoadLaeuft As Boolean
+    Private TaskbarWert As Boolean = True
+
+    ''' <summary>
+    ''' Mono creates the window anew when ShowInTaskbar changes while the window exists; from inside
+    ''' Load that raises Load again on a second window. While Load runs the value is only kept, and
+    ''' it is set once Load has finished.
+    ''' </summary>
+    Public Shadows Property ShowInTaskbar() As Boolean
+        Get
+            Return TaskbarWert
+        End Get
+        Set(ByVal value As Boolean)
+            TaskbarWert = value
+            If Not LoadLaeuft Then MyBase.ShowInTaskbar = value
+        End Set
+    End Property
+
+    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        LoadLaeuft = True
+        Try
+            MyBase.OnLoad(e)
+        Finally
+            LoadLaeuft = False
+        End Try
+        MyBase.ShowInTaskbar = TaskbarWert
+    End Sub
+
     ''' <summary>
     ''' Sets up what the start and the poll loop read and nothing else sets: the shared memory for
     ''' Mach3, the shortcut table, the status strip names and pictures, the re-initialisation
@@ -40,6 +68,13 @@ Partial Class MDIMain
 
         For Kanal As Integer = 1 To 6
             strProgressbarName(Kanal) = "lblProgressbar" & Kanal.ToString
+            ' Drehzahl: 1 statt 0 (Teiler), bis eine Konfiguration geladen wird
+            DrehzahlTakteProUmdrehung(Kanal) = 1
+            DrehzahlMultiplikator(Kanal) = 1
+            RPMResolution(Kanal) = 1
+            ' Texte für den Shared Memory, bevor der erste Kanal gelesen ist
+            OutputText(Kanal) = String.Empty
+            GlobalSensor(Kanal) = String.Empty
         Next
         For i As Integer = 0 To 3
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)

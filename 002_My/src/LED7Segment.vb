@@ -7,7 +7,8 @@ Namespace LED7SegmentWU
     ''' <summary>
     ''' Seven-segment LED display of the channel, speed, Mach3 and Oberschlitten windows. Value is
     ''' shown right-aligned in Stellenanzahl places: digits and "-" light their segments, "X", a
-    ''' space or any other character leaves its place dark, "$" with the next eight characters
+    ''' space or any other character leaves its place dark, the unit text after the reading takes
+    ''' no place, "$" with the next eight characters
     ''' lights the segments named there (a top, b top right, c bottom right, d bottom, e bottom
     ''' left, f top left, g middle; x none), and "." or "," lights the point of the place before.
     ''' The unit image that Unitsfont selects stands to the right of the digits.
@@ -92,8 +93,17 @@ Namespace LED7SegmentWU
         ''' </summary>
         Public Shared Function Segmente(Wert As String, Anzahl As Integer) As String()
             Dim Liste As New List(Of String)
+            ' The unit text after the reading (" mm", " inch") is shown by the unit image and
+            ' takes no place.
+            Dim Ende As Integer = Len(Wert)
+            For p As Integer = 2 To Len(Wert)
+                If Mid(Wert, p, 1) = " " AndAlso "0123456789.,".Contains(Mid(Wert, p - 1, 1)) Then
+                    Ende = p - 1
+                    Exit For
+                End If
+            Next
             Dim i As Integer = 1
-            Do While i <= Len(Wert)
+            Do While i <= Ende
                 Dim z As String = Mid(Wert, i, 1)
                 If z = "$" Then
                     Liste.Add(Replace(Mid(Wert, i + 1, 8), "x", ""))

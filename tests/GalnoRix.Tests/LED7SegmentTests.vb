@@ -11,8 +11,8 @@ Public Class LED7SegmentTests
     Public Sub Ziffern_rechtsbuendig_mit_Vorzeichen_und_Punkt()
         ' A channel reading: "X" keeps the sign place dark, the point belongs to the place before it.
         Assert.Equal({"", "", "bc", "abdeg.", "abcdg", "bcfg", "abcdef"}, LED7Segment.Segmente("X12.340", 7))
-        ' A negative reading with the culture's comma; a space (Mach3's padding) is dark too.
-        Assert.Equal({"g", "bc.", "abdeg", "", "acdfg"}, LED7Segment.Segmente("-1,2 5", 5))
+        ' The culture's comma; Mach3's leading space is a dark place, the unit text takes none.
+        Assert.Equal({"", "", "bc.", "abdeg", "acdfg"}, LED7Segment.Segmente(" 1,25 inch", 5))
         ' A text longer than the display (the dashes of a lost channel) shows its rightmost places.
         Assert.Equal({"g", "g", "g"}, LED7Segment.Segmente("-----------", 3))
     End Sub

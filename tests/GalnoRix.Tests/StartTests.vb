@@ -1,0 +1,143 @@
+Imports System.Threading
+Imports System.Linq
+Imports System.Windows.Forms
+Imports GalnoRix
+
+''' <summary>
+''' The program as My.Application starts it: MDIMain on its own UI thread, in an application domain
+''' of its own so that its global state and the other tests' stay apart. The program's default form
+''' instances belong to the UI thread, so every question goes through Invoke.
+''' </summary>
+Public Class Programmlauf
+    Inherits MarshalByRefObject
+
+    Private Hauptfenster As MDIMain
+    Private UI As Thread
+
+    Public Function Starten(ByVal Geraet As String) As String
+        Environment.SetEnvironmentVariable("GALNORIX_DEVICE", Geraet)
+        Dim Fehler As Exception = Nothing
+        Dim Gezeigt As New ManualResetEvent(False)
+        UI = New Thread(Sub()
+                            Try
+                                Hauptfenster = GalnoRix.My.MyProject.Forms.MDIMain
+                                Try
+                                    Hauptfenster.Show()
+                                Catch ex As IO.FileNotFoundException
+                                    ' MDIMain_Shown opens the command line as a settings file, and
+                                    ' here that holds the test host's arguments.
+                                End Try
+                                Gezeigt.Set()
+                                Application.Run(Hauptfenster)
+                            Catch ex As Exception
+                                Fehler = ex
+                                Gezeigt.Set()
+                            End Try
+                        End Sub)
+        UI.SetApartmentState(ApartmentState.STA)
+        UI.Start()
+        If Not Gezeigt.WaitOne(60000) Then Return "MDIMain was not shown"
+        Return If(Fehler Is Nothing, "", Fehler.ToString)
+    End Function
+
+    Public Function Warten(ByVal Bedingung As Func(Of Boolean)) As Boolean
+        Dim Ende As Date = Now.AddSeconds(20)
+        Do Until CBool(Hauptfenster.Invoke(Bedingung))
+            If Now > Ende Then Return False
+            Thread.Sleep(50)
+        Loop
+        Return True
+    End Function
+
+    Public Function Initialisiert() As Boolean
+        Return Warten(Function() Variable.IsInitialized AndAlso Hauptfenster.Visible)
+    End Function
+
+    Public Function Firmware() As String
+        Return Variable.FirmwareVersionMSB & "." & Variable.FirmwareVersionLSB
+    End Function
+
+    ''' <summary>The input ports that the status strip marks as carrying a channel.</summary>
+    Public Function Kanaele() As String
+        Warten(Function() Variable.ChannelConnected(1))
+        Return CStr(Hauptfenster.Invoke(Function() String.Join(" ", Enumerable.Range(1, 6).Where(Function(k) Variable.ChannelConnected(k)))))
+    End Function
+
+    Public Sub KanalAnzeigeOeffnen()
+        Hauptfenster.Invoke(Sub() Hauptfenster.mnuKanal1.PerformClick())
+    End Sub
+
+    Public Function Anzeige(ByVal Wert As String) As String
+        Dim Text As Func(Of String) = Function() GalnoRix.My.MyProject.Forms.frmAnzK1.Anzeige.Value
+        Warten(Function() Text() = Wert)
+        Return CStr(Hauptfenster.Invoke(Text))
+    End Function
+
+    Public Function Beenden() As Boolean
+        ' No exit question: the program skips it when ShowMessage is "0".
+        Dim Schluessel = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\GalnoRix")
+        Schluessel.SetValue("ShowMessage", "0")
+        Hauptfenster.BeginInvoke(Sub() Hauptfenster.mnuSchliessen.PerformClick())
+        Dim Beendet As Boolean = UI.Join(30000)
+        Schluessel.DeleteValue("ShowMessage")
+        Return Beendet
+    End Function
+
+End Class
+
+Public Class ProgrammStart
+    Implements IDisposable
+
+    Public ReadOnly Geraet As String = IO.Path.GetTempFileName()
+    Public ReadOnly Programm As Programmlauf
+    Private ReadOnly Domaene As AppDomain
+
+    Public Sub New()
+        Geraetedatei("1 A 12.34 mm")
+        Domaene = AppDomain.CreateDomain("GalnoRix", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Programm = CType(Domaene.CreateInstanceAndUnwrap(GetType(Programmlauf).Assembly.FullName, GetType(Programmlauf).FullName), Programmlauf)
+        Assert.Equal("", Programm.Starten(Geraet))
+    End Sub
+
+    Public Sub Geraetedatei(ByVal Kanal1 As String)
+        IO.File.WriteAllLines(Geraet, {"firmware 3.75", "serial 1 2 3 4 5 6 7", Kanal1, "2 B -1.2345 inch"})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim Beendet As Boolean = Programm.Beenden()
+        IO.File.Delete(Geraet)
+        Assert.True(Beendet, "File > Exit did not close the program")
+    End Sub
+
+End Class
+
+<Collection("Programmzustand")>
+Public Class StartTests
+    Implements IClassFixture(Of ProgrammStart)
+
+    Private ReadOnly P As ProgrammStart
+
+    Public Sub New(ByVal P As ProgrammStart)
+        Me.P = P
+    End Sub
+
+    <Fact>
+    Public Sub Start_InitialisesTheDeviceAndShowsItsChannels()
+        Assert.True(P.Programm.Initialisiert(), "device not initialised")
+        Assert.Equal("3.75", P.Programm.Firmware())
+        Assert.Equal("1 2", P.Programm.Kanaele())
+    End Sub
+
+    <Fact>
+    Public Sub Reading_ReachesItsChannelDisplayAndFollowsTheDevice()
+        P.Programm.KanalAnzeigeOeffnen()
+        ' 12.34 mm in the channel's unit; a channel shows inch until its configuration says mm.
+        Assert.Equal("X0.4858 inch", P.Programm.Anzeige("X0.4858 inch"))
+        P.Geraetedatei("1 A -7.5 mm")
+        Assert.Equal("-0.2953 inch", P.Programm.Anzeige("-0.2953 inch"))
+        IO.File.Delete(P.Geraet)
+        Assert.Equal("-----------", P.Programm.Anzeige("-----------"))
+        P.Geraetedatei("1 A 12.34 mm")
+    End Sub
+
+End Class
