@@ -33,6 +33,11 @@ Public Class WifiTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Variable.WifiConnected = False
         Variable.myClient.CloseConnection()
+        ' The receive thread reports the end a little later; the next test's connection must not see it.
+        Dim Ende As Date = Date.Now.AddSeconds(5)
+        Do While Variable.WifiTCPClientConnected And Date.Now < Ende
+            Thread.Sleep(10)
+        Loop
         Geraet.Close()
         Server.Stop()
         Environment.SetEnvironmentVariable("GALNORIX_DEVICE", UsbVorher)
