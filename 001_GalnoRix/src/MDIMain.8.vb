@@ -30,6 +30,21 @@ Partial Class MDIMain
     End Sub
 
     ''' <summary>
+    ''' The poll and sample loops end only through ExitThread, as in InitialisierenSys; when the
+    ''' program closes they must stop before the runtime ends their threads, which Mono does by
+    ''' aborting them into their error message.
+    ''' </summary>
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        ExitThread = True
+        MyBase.OnFormClosed(e)
+        Dim Ende As Date = Now.AddSeconds(3)
+        Do While (USBThread.IsBusy Or SampleThread.IsBusy) And Now < Ende
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>
     ''' Sets up what the start and the poll loop read and nothing else sets: the shared memory for
     ''' Mach3, the shortcut table, the status strip names and pictures, the re-initialisation
     ''' triggers, the device constants, the network properties and the language.
