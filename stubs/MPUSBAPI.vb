@@ -41,6 +41,8 @@ Public Module MPUSBAPI
     ' Device state set by requests.
     Private Skip As Byte
     Private WifiAn As Boolean
+    ''' <summary>The switching outputs 1..6 as the 76 or 91 request sets them (bytes 1..4, 12, 13).</summary>
+    Public ReadOnly Ausgaenge(6) As Byte
 
     Private Function Datei() As String
         Dim Pfad As String = Environment.GetEnvironmentVariable("GALNORIX_DEVICE")
@@ -139,6 +141,11 @@ Public Module MPUSBAPI
     ''' <summary>The device's reply to one request, Nothing where it sends none.</summary>
     Private Function Anfrage(ByVal d() As Byte) As Byte()
         Dim r As New List(Of Byte) From {d(0), 0}
+        If d(0) = &H76 Or d(0) = &H91 Then
+            For K As Integer = 1 To Math.Min(6, d.Length - 8)
+                Ausgaenge(K) = d(If(K <= 4, K, K + 7))
+            Next
+        End If
         Select Case d(0)
             Case &H0
                 r.AddRange({Minor, Major})

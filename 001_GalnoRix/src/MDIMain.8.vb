@@ -90,7 +90,13 @@ Partial Class MDIMain
             ' Texte für den Shared Memory, bevor der erste Kanal gelesen ist
             OutputText(Kanal) = String.Empty
             GlobalSensor(Kanal) = String.Empty
+            ' Texte, die XMLWriter mit ToString speichert, bevor ein Fenster sie setzt
+            For Each Texte As String() In {ckbTz_text, ckbTz_textOld, strDisplayTitel, strDisplayTitelTemp, strDrehzahlTitel, strDrehzahlTitelTemp, strVirtualDisplayTitel, strVirtualDisplayTitelTemp,
+                    strFileOutputPath, strFileOutputPathTemp, strFilePrefix, strFilePrefixTemp, strFileSuffix, strFileSuffixTemp, strKeyPrefix, strKeyPrefixTemp, strKeySuffix, strKeySuffixTemp, strIOInputDescription, strIOOutputDescription}
+                Texte(Kanal) = String.Empty
+            Next
         Next
+        CPTSeperator = String.Empty
         For i As Integer = 0 To 3
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
         Next

@@ -406,6 +406,8 @@ Partial Friend Module OpenSaveXML
                 blnMesswert(CByte(Index)) = Value
             Case "blnMesszeit"
                 blnMesszeit(CByte(Index)) = Value
+            Case "blnMessdatum"
+                blnMessdatum(CByte(Index)) = Value
             Case "blnMaxWert"
                 blnMaxWert(CByte(Index)) = Value
             Case "blnMinWert"

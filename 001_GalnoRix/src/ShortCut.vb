@@ -39,7 +39,8 @@ Module ShortCut
         ' The match below runs after releases too: letting go of one key of a three-key
         ' combination can fire a two-key shortcut whose keys are still held.
         MyShortCut(key) = flag
-
+        ' With no key held every entry without keys would match, so nothing is looked up then.
+        If Array.IndexOf(MyShortCut, True) < 0 Then Exit Sub
 
         ' Every entry is compared and the last match wins; intTmp stays -1 when nothing matches.
         For i As Integer = 0 To UserShortCuts.Length - 1

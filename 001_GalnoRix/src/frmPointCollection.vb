@@ -55,6 +55,15 @@ Friend Class frmPointCollection
         HolesMode = chkHolesMode.Checked
     End Sub
 
+    Public Sub cmdImport_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim Datei As String
+        Using dlg As New OpenFileDialog With {.Title = strfrmPointCollection(42), .Filter = strfrmPointCollection(41), .DefaultExt = strfrmPointCollection(43)}
+            If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
+            Datei = dlg.FileName
+        End Using
+        Importieren(Datei)
+    End Sub
+
     ''' <summary>
     ''' Reads a CSV coordinate table into PointNames and Point (at most 256 points): one point a
     ''' line, "name; X; Y; Z; diameter" with the invariant decimal point and PointCollectionSeperator
@@ -62,12 +71,7 @@ Friend Class frmPointCollection
     ''' column names (DIMNames). The units are those of UnitCoordinates. Then the point collection
     ''' opens anew with the imported points.
     ''' </summary>
-    Public Sub cmdImport_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim Datei As String
-        Using dlg As New OpenFileDialog With {.Title = strfrmPointCollection(42), .Filter = strfrmPointCollection(41), .DefaultExt = strfrmPointCollection(43)}
-            If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
-            Datei = dlg.FileName
-        End Using
+    Public Sub Importieren(ByVal Datei As String)
         Dim Trenner As String = If(String.IsNullOrEmpty(PointCollectionSeperator), ";", PointCollectionSeperator)
         Dim n As Integer = 0
         ReDim PointNames(255)
