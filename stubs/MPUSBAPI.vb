@@ -201,6 +201,17 @@ Public Module MPUSBAPI
                         r.AddRange(New ArraySegment(Of Byte)(g(K), 4, 4))
                     Next
                 End If
+            ' No WiFi module sits behind this device: the requests that tunnel AT text to it get
+            ' replies of their lengths with nothing in them (no text received, flash empty).
+            Case &H78, &H7E
+                r.AddRange(New Byte(61) {})
+            Case &H79, &H7C
+                r.Add(0)
+            Case &H7A, &H7B, &H7D
+                r.AddRange(New Byte(1) {})
+            Case &H7F
+            Case &H84
+                r.AddRange(New Byte(3) {})
             Case Else
                 Return Nothing
         End Select

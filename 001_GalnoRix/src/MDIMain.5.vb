@@ -214,6 +214,7 @@ Partial Class MDIMain
     End Sub
 
     Private Sub mnuProzessor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProzessor.Click
+        frmProzessor.MdiParent = Me             ' vor dem Fenster gesetzt: Mono macht ein geladenes Fenster nicht mehr zum MDI-Kind
         frmProzessor.Show()
     End Sub
 

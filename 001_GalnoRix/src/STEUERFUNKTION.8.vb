@@ -754,6 +754,7 @@ Partial Module STEUERFUNKTION
                                 ZeroOnCaptureCalled(Kanal) = True
                                 MsgBox("Bitte den Prozessor für Kanal " & Kanal & " einschalten.")
                                 ProzessorKonfKanal = Kanal
+                                frmProzessor.MdiParent = MDIMain
                                 frmProzessor.Show()
                                 ZeroOnCaptureCalled(Kanal) = False
                             End If
@@ -767,6 +768,7 @@ Partial Module STEUERFUNKTION
                                 ZeroOnCaptureCalled(Kanal) = True
                                 MsgBox("Bitte den Prozessor für Kanal " & Kanal & " einschalten.")
                                 ProzessorKonfKanal = Kanal
+                                frmProzessor.MdiParent = MDIMain
                                 frmProzessor.Show()
                                 ZeroOnCaptureCalled(Kanal) = False
                             End If
