@@ -73,14 +73,21 @@ Public Class Programmlauf
         Return CStr(Hauptfenster.Invoke(Text))
     End Function
 
+    ''' <summary>File > Schliessen, with Yes to the exit question.</summary>
     Public Function Beenden() As Boolean
-        ' No exit question: the program skips it when ShowMessage is "0".
-        Dim Schluessel = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\GalnoRix")
-        Schluessel.SetValue("ShowMessage", "0")
         Hauptfenster.BeginInvoke(Sub() Hauptfenster.mnuSchliessen.PerformClick())
-        Dim Beendet As Boolean = UI.Join(30000)
-        Schluessel.DeleteValue("ShowMessage")
-        Return Beendet
+        Dim Ende As Date = Now.AddSeconds(30)
+        Do Until UI.Join(100) OrElse Now > Ende
+            Try
+                Hauptfenster.BeginInvoke(Sub()
+                                             Dim Frage = GalnoRix.My.MyProject.Forms.frmMessageBox
+                                             If Frage.Visible Then Frage.cmdJa.PerformClick()
+                                         End Sub)
+            Catch ex As InvalidOperationException
+                ' the main window is already gone
+            End Try
+        Loop
+        Return Not UI.IsAlive
     End Function
 
 End Class
