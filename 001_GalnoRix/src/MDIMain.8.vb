@@ -87,12 +87,12 @@ Partial Class MDIMain
             DrehzahlTakteProUmdrehung(Kanal) = 1
             DrehzahlMultiplikator(Kanal) = 1
             RPMResolution(Kanal) = 1
-            ' Texte für den Shared Memory, bevor der erste Kanal gelesen ist
-            OutputText(Kanal) = String.Empty
-            GlobalSensor(Kanal) = String.Empty
-            ' Texte, die XMLWriter mit ToString speichert, bevor ein Fenster sie setzt
-            For Each Texte As String() In {ckbTz_text, ckbTz_textOld, strDisplayTitel, strDisplayTitelTemp, strDrehzahlTitel, strDrehzahlTitelTemp, strVirtualDisplayTitel, strVirtualDisplayTitelTemp,
-                    strFileOutputPath, strFileOutputPathTemp, strFilePrefix, strFilePrefixTemp, strFileSuffix, strFileSuffixTemp, strKeyPrefix, strKeyPrefixTemp, strKeySuffix, strKeySuffixTemp, strIOInputDescription, strIOOutputDescription}
+        Next
+        ' Leere Texte statt Nothing: der Shared Memory schreibt OutputText und GlobalSensor vor dem
+        ' ersten gelesenen Kanal, XMLWriter speichert die übrigen mit ToString, bevor ein Fenster sie setzt
+        For Each Texte As String() In {OutputText, GlobalSensor, ckbTz_text, ckbTz_textOld, strDisplayTitel, strDisplayTitelTemp, strDrehzahlTitel, strDrehzahlTitelTemp, strVirtualDisplayTitel, strVirtualDisplayTitelTemp,
+                strFileOutputPath, strFileOutputPathTemp, strFilePrefix, strFilePrefixTemp, strFileSuffix, strFileSuffixTemp, strKeyPrefix, strKeyPrefixTemp, strKeySuffix, strKeySuffixTemp, strIOInputDescription, strIOOutputDescription}
+            For Kanal As Integer = 1 To 6
                 Texte(Kanal) = String.Empty
             Next
         Next
