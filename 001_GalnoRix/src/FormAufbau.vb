@@ -1,4 +1,4 @@
-''' <summary>
+﻿''' <summary>
 ''' Shared layout of the small windows whose designer files are missing: their captions from the
 ''' language tables and the stored settings they show, one row each in a two-column table (caption,
 ''' control). A control writes its setting back as soon as it changes; a per-channel setting is
@@ -22,8 +22,9 @@ Module FormAufbau
     Private Sub Zeile(ByVal frm As Form, ByVal Beschriftung As String, ByVal ctl As Control)
         Dim p As TableLayoutPanel = Tafel(frm)
         If Beschriftung Is Nothing Then
+            ' No column span: Mono sizes both AutoSize columns to 0 under a spanning control.
             p.Controls.Add(ctl)
-            p.SetColumnSpan(ctl, 2)
+            p.Controls.Add(New Label With {.AutoSize = True})
         Else
             p.Controls.Add(New Label With {.Text = Beschriftung, .AutoSize = True, .Anchor = AnchorStyles.Left})
             p.Controls.Add(ctl)
