@@ -31,8 +31,9 @@ Module ComPort
 	Delegate Sub dlgComPortReceiveList()
 
 	''' <summary>
-	''' Returns 1 on success and -1 if the name or opening is rejected. An open port is closed and
-	''' reconfigured, then the sender thread is started.
+	''' Returns 1 on success and -1 if the name or opening is rejected, whose message then stands in
+	''' strComPortCommunication. An open port is closed and reconfigured, then the sender thread is
+	''' started.
 	''' </summary>
 	Public Function OpenCOMPort( _
 	 ByVal PortName As String, _
@@ -48,8 +49,9 @@ Module ComPort
 		' A rejected name returns -1 before the current port is closed.
 		Try
 			MyComPort.PortName = PortName
-		Catch
+		Catch ex As Exception
 			OpenCOMPort = -1
+			strComPortCommunication = ex.Message
 			Exit Function
 		End Try
 
@@ -80,6 +82,7 @@ Module ComPort
 			readThread.Start()
 		Catch ex As Exception
 			OpenCOMPort = -1
+			strComPortCommunication = ex.Message
 		End Try
 	End Function
 

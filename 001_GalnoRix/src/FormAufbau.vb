@@ -19,7 +19,8 @@ Module FormAufbau
         Return p
     End Function
 
-    Private Sub Zeile(ByVal frm As Form, ByVal Beschriftung As String, ByVal ctl As Control)
+    ''' <summary>One row: the caption (Nothing: an empty cell after the control) and the control.</summary>
+    Public Sub Zeile(ByVal frm As Form, ByVal Beschriftung As String, ByVal ctl As Control)
         Dim p As TableLayoutPanel = Tafel(frm)
         If Beschriftung Is Nothing Then
             ' No column span: Mono sizes both AutoSize columns to 0 under a spanning control.

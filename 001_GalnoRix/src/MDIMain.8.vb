@@ -107,6 +107,19 @@ Partial Class MDIMain
         ConstantDisconnection = 10
         ConstantZero = 10
 
+        ' Com Port: die Vorgaben von OpenCOMPort, erste Codierung und Datenart, ohne Start- und
+        ' Vorzeichenbytes ("None"), bis das Fenster oder eine Konfiguration sie setzt
+        frmComPortBaudrate = 115200
+        frmComPortDatabits = 8
+        frmComPortStopbits = IO.Ports.StopBits.One
+        frmComPortStartByteType = 1
+        frmComPortSendDataType = 1
+        frmComPortEncoding = 1
+        frmComPortMultiplikator = 1
+        frmComPortStartByteString = "None"
+        frmComPortMinusByteString = "None"
+        frmComPortPlusByteString = "None"
+
         WifiSamplePause = WifiSamplePauseGetRegistry()
         If WifiSamplePause = 255 Then WifiSamplePause = 15         ' kein gültiger Wert gespeichert
 
