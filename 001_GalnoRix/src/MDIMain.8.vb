@@ -104,6 +104,8 @@ Partial Class MDIMain
         InitTrigger = 20
         InitTriggerUp = 20
         DisconnectDauer = 10000000                                  ' 1 s in Ticks
+        ' Mach3: ein Befehlscoil wirkt einmal je Puls; 1 s in Ticks wie der Feed Hold Puls (Mach3.CheckDeviation)
+        Mach3EventDauer = 10000000
         ConstantDisconnection = 10
         ConstantZero = 10
 

@@ -954,6 +954,15 @@ Partial Module STEUERFUNKTION
         End Select
 
 
+        ' Der Server meldet neue und getrennte Clients mit UpdateClientList; nach dem letzten
+        ' Client kommt keine Anfrage mehr, darum nicht erst in der Slave-Schleife
+        If UpdateClientList Then
+            If IsfrmMach3Loaded Then
+                UpdateClientList = False
+                RefreshfrmMach3 = True
+            End If
+        End If
+
         If TCPModbusEnabled Then
 
             With myServer
@@ -967,12 +976,6 @@ Partial Module STEUERFUNKTION
                         .ReadWriteSlave = Mach3UpdateSlaveIndex
 
                         Mach3.ConnectionAliveToggle(Mach3UpdateSlaveIndex)
-                        If UpdateClientList Then
-
-                            If IsfrmMach3Loaded Then
-                                RefreshfrmMach3 = True
-                            End If
-                        End If
 
                         For Kanal = 1 To 4
                             ' Addresses 18, 20, 22 and 24 are two apart, one pair per DRO value.

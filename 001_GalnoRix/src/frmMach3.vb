@@ -4,7 +4,11 @@ Imports LED7SegmentWU
 ''' Mach3 link (module Mach3, Modbus server myServer): the slaves 1 to 10 (red while in feed hold;
 ''' a click makes one the active slave), the active slave's Mach3 DROs in the LED controls
 ''' (GetMach3DROs), its deviations from the channels (UpdateDeviation, run by this window's timer)
-''' and the connected clients, refreshed when RefreshfrmMach3 is set.
+''' and the connected clients, refreshed when RefreshfrmMach3 is set. On the left the settings:
+''' TCP Modbus on or off, Mach3 on this PC or another, and for the active slave its description,
+''' the channel of each axis, the speed sensor and the deviation warning. The controls write the
+''' values at once; Ok keeps them in the Temp twins and opens or closes the server as the setting
+''' says, Abbrechen takes them back from the Temp twins.
 ''' </summary>
 Public Class frmMach3
     Inherits Form
@@ -18,7 +22,15 @@ Public Class frmMach3
     Private lblDROs As New Label With {.AutoSize = True}
     Private lblClients As New Label With {.AutoSize = True}
     Private WithEvents tmrAnzeige As New Timer With {.Interval = 200}
+    Private WithEvents cmdOk As New Button With {.AutoSize = True}
+    Private WithEvents cmdCancel As New Button With {.AutoSize = True}
     Private Slaves() As Label
+    Private Verwerfen As Boolean
+    ' Die Einstellungen des aktiven Slaves: Beschreibung, Achsen X, Y, Z, 4, Sensor, Abweichung, Warnzeit
+    Private txtBeschreibung, txtAbweichung, txtWarnzeit As TextBox
+    Private cmbAchse(3) As ComboBox
+    Private cmbSensor As ComboBox
+    Private chkWarnung(3) As CheckBox
 
     Public Sub New()
         Slaves = {lblSlave1, lblSlave2, lblSlave3, lblSlave4, lblSlave5, lblSlave6, lblSlave7, lblSlave8, lblSlave9, lblSlave10}
@@ -49,8 +61,12 @@ Public Class frmMach3
         p.Controls.Add(lblClients)
         p.Controls.Add(lstClients)
         p.SetColumnSpan(lstClients, 3)
-        Controls.Add(p)
-        Size = New Size(560, 380)
+        Dim Rahmen As New Panel With {.Dock = DockStyle.Fill}
+        Rahmen.Controls.Add(p)
+        Controls.Add(Rahmen)
+        ' Die Einstellungen links, in der Tafel von FormAufbau
+        Controls.Add(New TableLayoutPanel With {.ColumnCount = 2, .AutoSize = True, .Dock = DockStyle.Left, .Padding = New Padding(8)})
+        Size = New Size(1000, 440)
     End Sub
 
     Private Sub frmMach3_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
@@ -63,6 +79,43 @@ Public Class frmMach3
         For i As Integer = 1 To 10
             Slaves(i - 1).Text = If(String.IsNullOrEmpty(Mach3SlaveDescription(i)), CStr(i), Mach3SlaveDescription(i))
         Next
+        cmdOk.Text = strfrmMach3(24)
+        cmdCancel.Text = strfrmMach3(25)
+        SetUndoValues()
+
+        Schalter(Me, strfrmMach3(2), TCPModbusEnabled, Sub(b) TCPModbusEnabled = b)
+        Auswahl(Me, String.Empty, strfrmMach3, 6, 7, Mach3PC - 1, Sub(i) Mach3PC = CByte(i + 1)).Width = 330
+        Zeile(Me, strfrmMach3(29), New Label With {.Text = ShowIP4Vista(), .AutoSize = True})
+        Beschriften(Me, strfrmMach3, 9)
+        txtBeschreibung = Feld(Me, strfrmMach3(36), String.Empty,
+            Sub(t)
+                Mach3SlaveDescription(Mach3ActiveSlave) = t
+                Slaves(Mach3ActiveSlave - 1).Text = If(t = String.Empty, CStr(Mach3ActiveSlave), t)
+            End Sub)
+        Dim Zuordnung()() As Byte = {ChannelAssignmentX, ChannelAssignmentY, ChannelAssignmentZ, ChannelAssignment4}
+        For i As Integer = 0 To 3
+            Dim Achse() As Byte = Zuordnung(i)
+            cmbAchse(i) = Auswahl(Me, {"X", "Y", "Z", "4"}(i), strfrmMach3, 10, 15, 0, Sub(k) Achse(Mach3ActiveSlave) = CByte(k))
+        Next
+        Beschriften(Me, strfrmMach3, 16)
+        cmbSensor = Auswahl(Me, strfrmMach3(17), strfrmMach3, 18, 19, 0, Sub(k) SensorAssignment(Mach3ActiveSlave) = CByte(k))
+        Beschriften(Me, strfrmMach3, 21)
+        txtAbweichung = Feld(Me, strfrmMach3(22), String.Empty, Sub(t) Mach3MaxDeviation(Mach3ActiveSlave) = CDec(ValIP(t)))
+        ' Warnung je Achse (Mach3Deviation 1..4) nach der Warnzeit in ms
+        Dim Warnen As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+        For i As Integer = 0 To 3
+            Dim Achse As Integer = i + 1
+            chkWarnung(i) = New CheckBox With {.Text = {"X", "Y", "Z", "4"}(i), .AutoSize = True}
+            AddHandler chkWarnung(i).CheckedChanged, Sub(o, ev) Mach3WarningEnabled(Achse, Mach3ActiveSlave) = CType(o, CheckBox).Checked
+            Warnen.Controls.Add(chkWarnung(i))
+        Next
+        txtWarnzeit = New TextBox With {.Width = 60}
+        AddHandler txtWarnzeit.Validated, Sub() Mach3WarningTime(Mach3ActiveSlave) = CDec(ValIP(txtWarnzeit.Text))
+        Warnen.Controls.AddRange(New Control() {txtWarnzeit, New Label With {.Text = "ms", .AutoSize = True}})
+        Zeile(Me, strfrmMach3(28), Warnen)
+        Dim Knoepfe As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+        Knoepfe.Controls.AddRange(New Control() {cmdOk, cmdCancel})
+        Zeile(Me, String.Empty, Knoepfe)
         Titel()
         RefreshfrmMach3 = True
         IsfrmMach3Loaded = True
@@ -71,19 +124,76 @@ Public Class frmMach3
 
     Private Sub frmMach3_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         tmrAnzeige.Stop()
+        ' Erst hier: ein Feld mit dem Fokus schreibt beim Schliessen noch seinen Text
+        If Verwerfen Then UndoChanges()
         IsfrmMach3Loaded = False
     End Sub
 
+    ''' <summary>The title and the settings of the active slave.</summary>
     Private Sub Titel()
-        Text = strfrmMach3(1) & strfrmMach3(35) & Mach3ActiveSlave
+        Dim s As Byte = Mach3ActiveSlave
+        Text = strfrmMach3(1) & strfrmMach3(35) & s
         For i As Integer = 1 To 10
-            Slaves(i - 1).BorderStyle = If(i = Mach3ActiveSlave, BorderStyle.FixedSingle, BorderStyle.None)
+            ' Mono zeichnet den Text eines Labels mit Rahmen nicht: der aktive Slave ist fett
+            Slaves(i - 1).Font = New Font(Font, If(i = s, FontStyle.Bold Or FontStyle.Underline, FontStyle.Regular))
         Next
+        txtBeschreibung.Text = Mach3SlaveDescription(s)
+        cmbAchse(0).SelectedIndex = ChannelAssignmentX(s)
+        cmbAchse(1).SelectedIndex = ChannelAssignmentY(s)
+        cmbAchse(2).SelectedIndex = ChannelAssignmentZ(s)
+        cmbAchse(3).SelectedIndex = ChannelAssignment4(s)
+        cmbSensor.SelectedIndex = SensorAssignment(s)
+        txtAbweichung.Text = Mach3MaxDeviation(s).ToString(Globalization.CultureInfo.InvariantCulture)
+        For i As Integer = 0 To 3
+            chkWarnung(i).Checked = Mach3WarningEnabled(i + 1, s)
+        Next
+        txtWarnzeit.Text = Mach3WarningTime(s).ToString(Globalization.CultureInfo.InvariantCulture)
     End Sub
 
     Private Sub lblSlave_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ' Ein geändertes Feld gehört noch zum bisherigen Slave
+        Validate()
         Mach3ActiveSlave = CByte(CType(sender, Label).Tag)
         Titel()
+    End Sub
+
+    Private Sub cmdOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOk.Click
+        SetUndoValues()
+        myServer.CloseConnection()
+        If TCPModbusEnabled Then myServer.OpenConnection()
+        Close()
+    End Sub
+
+    Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
+        Verwerfen = True
+        Close()
+    End Sub
+
+    ''' <summary>The per-slave settings and their Temp twins, in the same order.</summary>
+    Private Function Einstellungen() As Array()()
+        Return {New Array() {ChannelAssignmentX, ChannelAssignmentY, ChannelAssignmentZ, ChannelAssignment4, SensorAssignment, Mach3MaxDeviation, Mach3WarningEnabled, Mach3WarningTime, Mach3SlaveDescription},
+                New Array() {ChannelAssignmentXTemp, ChannelAssignmentYTemp, ChannelAssignmentZTemp, ChannelAssignment4Temp, SensorAssignmentTemp, Mach3MaxDeviationTemp, Mach3WarningEnabledTemp, Mach3WarningTimeTemp, Mach3SlaveDescriptionTemp}}
+    End Function
+
+    ''' <summary>Keeps the current settings in the Temp twins, which Abbrechen goes back to.</summary>
+    Private Sub SetUndoValues()
+        TCPModbusEnabledTemp = TCPModbusEnabled
+        Mach3PCTemp = Mach3PC
+        Mach3ActiveSlaveTemp = Mach3ActiveSlave
+        Dim e As Array()() = Einstellungen()
+        For i As Integer = 0 To e(0).Length - 1
+            Array.Copy(e(0)(i), e(1)(i), e(0)(i).Length)
+        Next
+    End Sub
+
+    Private Sub UndoChanges()
+        TCPModbusEnabled = TCPModbusEnabledTemp
+        Mach3PC = Mach3PCTemp
+        Mach3ActiveSlave = Mach3ActiveSlaveTemp
+        Dim e As Array()() = Einstellungen()
+        For i As Integer = 0 To e(0).Length - 1
+            Array.Copy(e(1)(i), e(0)(i), e(0)(i).Length)
+        Next
     End Sub
 
     Private Sub tmrAnzeige_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrAnzeige.Tick

@@ -55,7 +55,7 @@ Public Class ComPortWindowTests
     ''' The control in the row of this caption (FormAufbau adds the caption, then the control), or
     ''' Versatz controls after the caption.
     ''' </summary>
-    Private Shared Function Zeile(ByVal f As Form, ByVal Beschriftung As String, Optional ByVal Versatz As Integer = 1) As Control
+    Friend Shared Function Zeile(ByVal f As Form, ByVal Beschriftung As String, Optional ByVal Versatz As Integer = 1) As Control
         Dim Tafel As TableLayoutPanel = f.Controls.OfType(Of TableLayoutPanel)().First()
         Dim l As Control = Tafel.Controls.Cast(Of Control)().First(Function(c) TypeOf c Is Label AndAlso c.Text = Beschriftung)
         Return Tafel.Controls(Tafel.Controls.IndexOf(l) + Versatz)
