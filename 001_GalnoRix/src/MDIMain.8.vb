@@ -104,8 +104,23 @@ Partial Class MDIMain
         InitTrigger = 20
         InitTriggerUp = 20
         DisconnectDauer = 10000000                                  ' 1 s in Ticks
+        ' Mach3: ein Befehlscoil wirkt einmal je Puls; 1 s in Ticks wie der Feed Hold Puls (Mach3.CheckDeviation)
+        Mach3EventDauer = 10000000
         ConstantDisconnection = 10
         ConstantZero = 10
+
+        ' Com Port: die Vorgaben von OpenCOMPort, erste Codierung und Datenart, ohne Start- und
+        ' Vorzeichenbytes ("None"), bis das Fenster oder eine Konfiguration sie setzt
+        frmComPortBaudrate = 115200
+        frmComPortDatabits = 8
+        frmComPortStopbits = IO.Ports.StopBits.One
+        frmComPortStartByteType = 1
+        frmComPortSendDataType = 1
+        frmComPortEncoding = 1
+        frmComPortMultiplikator = 1
+        frmComPortStartByteString = "None"
+        frmComPortMinusByteString = "None"
+        frmComPortPlusByteString = "None"
 
         WifiSamplePause = WifiSamplePauseGetRegistry()
         If WifiSamplePause = 255 Then WifiSamplePause = 15         ' kein gültiger Wert gespeichert
