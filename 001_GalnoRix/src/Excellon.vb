@@ -3,7 +3,7 @@ Module Excellon
 #Region "Structures"
 
     ''' <summary>
-    ''' The parser in this module fills Diameter, X and Y in millimetres; Z keeps its default of 0.
+    ''' The parser in this module fills Diameter, X and Y in millimetres and Tool; Z keeps its default of 0.
     ''' </summary>
     Public Structure Hole
         '''<summary>
@@ -22,6 +22,11 @@ Module Excellon
         Public Y As Decimal
 
         Public Z As Decimal
+
+        '''<summary>
+        '''Definiert das Werkzeug der Bohrung, wie die Datei es nennt (T1, T2, ...).
+        '''</summary>
+        Public Tool As String
     End Structure
 
 #End Region
@@ -223,7 +228,8 @@ Module Excellon
                                     HoleCoordIndex += 1
 
                                     'Hole Diameter
-                                    NewHoles(HoleCoordIndex).Diameter = CDbl(HoleTypes(ToolIndex)) * 25.4
+                                    NewHoles(HoleCoordIndex).Diameter = CDbl(HoleTypes(ToolIndex)) * If(Function1 = 2, 25.4, 1)
+                                    NewHoles(HoleCoordIndex).Tool = "T" & ToolIndex
                                     Select Case Function1
                                         Case 1
                                             ' Four implied decimals: metric X125000 gives 12.5 mm;

@@ -111,6 +111,17 @@ Partial Class MDIMain
         If WifiSamplePause = 255 Then WifiSamplePause = 15         ' kein gültiger Wert gespeichert
 
         MyNetworkProperties = My.Forms.frmWiFiSettings.GetNetworkProperties()
+
+        ' CNC: fünf Sekunden (in Ticks) zum Lesen einer Bohrdatei, Massstab 1, und für X, Y und Z der
+        ' Punkte, Werkzeuge und Messungen die Kanäle 1, 2 und 3 (Listenindex 0, 1, 2), bis eine
+        ' Konfiguration anderes lädt
+        ExcellonProcessingTime = 50000000
+        ExcellonScale = 1
+        ChannelAssignmentPointY = 1 : ChannelAssignmentPointZ = 2
+        ChannelAssignmentToolY = 1 : ChannelAssignmentToolZ = 2
+        ChannelAssignmentCCY = 1 : ChannelAssignmentMPFY = 1 : ChannelAssignmentCCFY = 1
+        ChannelAssignmentMSAY = 1 : ChannelAssignmentMSAZ = 2
+        ChannelAssignmentMSLY = 1 : ChannelAssignmentMSLZ = 2
     End Sub
 
 End Class

@@ -110,7 +110,7 @@ Public Class DecoderTests
         Variable.ExcellonProcessingTime = 50000000
         Excellon.ExcellonReader(New ArrayList From {"M71", "T1C0.5", "T1", "X125000Y-30000", "M30"})
         Assert.Equal(1, Variable.NumberOfHoles)
-        Assert.Equal(12.7D, Variable.Holes(1).Diameter)
+        Assert.Equal(0.5D, Variable.Holes(1).Diameter)
         Assert.Equal(12.5D, Variable.Holes(1).X)
         Assert.Equal(-3D, Variable.Holes(1).Y)
     End Sub
