@@ -38,10 +38,10 @@ Module FormAufbau
         Next
     End Sub
 
-    ''' <summary>A text field; Setzen gets the text when the field is left.</summary>
+    ''' <summary>A text field; Setzen, if given, gets the text when the field is left.</summary>
     Public Function Feld(ByVal frm As Form, ByVal Beschriftung As String, ByVal Wert As Object, ByVal Setzen As Action(Of String)) As TextBox
         Dim t As New TextBox With {.Text = Convert.ToString(Wert, Globalization.CultureInfo.InvariantCulture), .Width = 160}
-        AddHandler t.Validated, Sub() Setzen(t.Text)
+        If Setzen IsNot Nothing Then AddHandler t.Validated, Sub() Setzen(t.Text)
         Zeile(frm, Beschriftung, t)
         Return t
     End Function
@@ -60,7 +60,7 @@ Module FormAufbau
 
     Public Function Schalter(ByVal frm As Form, ByVal Beschriftung As String, ByVal Wert As Boolean, ByVal Setzen As Action(Of Boolean)) As CheckBox
         Dim c As New CheckBox With {.Text = Beschriftung, .Checked = Wert, .AutoSize = True}
-        AddHandler c.CheckedChanged, Sub() Setzen(c.Checked)
+        If Setzen IsNot Nothing Then AddHandler c.CheckedChanged, Sub() Setzen(c.Checked)
         Zeile(frm, Nothing, c)
         Return c
     End Function
@@ -84,5 +84,105 @@ Module FormAufbau
         Zeile(frm, Beschriftung, c)
         Return c
     End Function
+
+    ''' <summary>A button whose click runs Aktion.</summary>
+    Public Function Schaltflaeche(ByVal frm As Form, ByVal Beschriftung As String, ByVal Aktion As Action) As Button
+        Dim b As New Button With {.Text = Beschriftung, .AutoSize = True}
+        AddHandler b.Click, Sub() Aktion()
+        Zeile(frm, Nothing, b)
+        Return b
+    End Function
+
+    ''' <summary>
+    ''' The number in a field (invariant point, a comma read as the point). Text that is no number
+    ''' is refused: a message asks for the field by its caption, the field gets the focus, and the
+    ''' result is False. With Leer, an empty field is allowed and gives NaN.
+    ''' </summary>
+    Public Function Zahl(ByVal t As TextBox, ByVal Beschriftung As String, ByRef Wert As Double, Optional ByVal Leer As Boolean = False) As Boolean
+        If Leer And Trim(t.Text) = "" Then
+            Wert = Double.NaN
+            Return True
+        End If
+        If Double.TryParse(Replace(t.Text, ",", "."), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Wert) Then Return True
+        MsgBox(Beschriftung & "?", MsgBoxStyle.Exclamation)
+        t.Focus()
+        Return False
+    End Function
+
+    ''' <summary>A whole number from 1 to Hoechstens in a field; anything else is refused as by Zahl.</summary>
+    Public Function Anzahl(ByVal t As TextBox, ByVal Beschriftung As String, ByRef n As Integer, ByVal Hoechstens As Integer) As Boolean
+        Dim v As Double
+        If Not Zahl(t, Beschriftung, v) Then Return False
+        If v >= 1 And v <= Hoechstens And v = Int(v) Then
+            n = CInt(v)
+            Return True
+        End If
+        MsgBox(Beschriftung & "?", MsgBoxStyle.Exclamation)
+        t.Focus()
+        Return False
+    End Function
+
+    ''' <summary>A result in a field, rounded to four decimals, with the invariant point.</summary>
+    Public Sub Anzeigen(ByVal t As TextBox, ByVal Wert As Double)
+        t.Text = Math.Round(Wert, 4).ToString(Globalization.CultureInfo.InvariantCulture)
+    End Sub
+
+    ''' <summary>
+    ''' Two fields for one value in two forms (radius and diameter, half and whole angle): a number
+    ''' typed into a follows in b as a x Faktor, and the other way round; emptying one empties both.
+    ''' </summary>
+    Public Sub Paar(ByVal a As TextBox, ByVal b As TextBox, ByVal Faktor As Double)
+        Dim Laeuft As Boolean
+        Dim Folgen = Sub(von As TextBox, nach As TextBox, f As Double)
+                         If Laeuft Then Exit Sub
+                         Laeuft = True
+                         Dim v As Double
+                         If Trim(von.Text) = "" Then
+                             nach.Text = ""
+                         ElseIf Double.TryParse(Replace(von.Text, ",", "."), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, v) Then
+                             Anzeigen(nach, v * f)
+                         End If
+                         Laeuft = False
+                     End Sub
+        AddHandler a.TextChanged, Sub() Folgen(a, b, Faktor)
+        AddHandler b.TextChanged, Sub() Folgen(b, a, 1 / Faktor)
+    End Sub
+
+    ''' <summary>
+    ''' The live reading of the channel chosen in a channel list (Index 0 = channel 1) into the
+    ''' field t; with no channel chosen, the message Meldung and False.
+    ''' </summary>
+    Public Function Messen(ByVal Index As Integer, ByVal t As TextBox, ByVal Meldung As String) As Boolean
+        If Index < 0 Or Index > 5 Then
+            MsgBox(Meldung, MsgBoxStyle.Exclamation)
+            Return False
+        End If
+        Anzeigen(t, DisplayValue(Index + 1))
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Sets the channel chosen in a channel list (Index 0 = channel 1) through the processor so that
+    ''' the point Wert reads 0; with no channel chosen, the message Meldung.
+    ''' </summary>
+    Public Sub Nullpunkt(ByVal Index As Integer, ByVal Wert As Double, ByVal Meldung As String)
+        If Index < 0 Or Index > 5 Then
+            MsgBox(Meldung, MsgBoxStyle.Exclamation)
+        Else
+            frmProzessor.SetValue(CByte(Index + 1), CDec(DisplayValue(Index + 1) - Wert))
+        End If
+    End Sub
+
+    ''' <summary>One switch a channel (the texts von..von + 5 of a table) for the slots 1..6 of Werte, in one row.</summary>
+    Public Sub Kanalschalter(ByVal frm As Form, ByVal Beschriftung As String, ByVal Texte() As String, ByVal von As Integer, ByVal Werte() As Boolean)
+        Dim p As New FlowLayoutPanel With {.AutoSize = True}
+        For k As Integer = 1 To 6
+            Dim Kanal As Integer = k
+            Dim c As New CheckBox With {.Text = Texte(von + k - 1), .Checked = Werte(k), .AutoSize = True}
+            AddHandler c.CheckedChanged, Sub() Werte(Kanal) = c.Checked
+            p.Controls.Add(c)
+        Next
+        Zeile(frm, Beschriftung, p)
+    End Sub
 
 End Module

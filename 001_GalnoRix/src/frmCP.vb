@@ -229,7 +229,8 @@ Public Class frmCP
     ''' Moves ActualPoint by Schritt within the holes (Excellon, 1 to NumberOfHoles) or the imported
     ''' points (0 up), and sets the point offsets of the channels assigned to X, Y and Z
     ''' (ChannelAssignmentPointX/Y/Z, zero-based) so that they read 0 over the point. Coordinates
-    ''' are in mm, or inch for DataType 2, and are converted to each channel's unit.
+    ''' are in mm, or inch for DataType 2, the holes' X and Y times the scale ExcellonScale, and are
+    ''' converted to each channel's unit.
     ''' </summary>
     Private Sub PunktAnfahren(ByVal Schritt As Integer)
         Dim Erster As Integer = If(PointNames Is Nothing, 1, 0)
@@ -238,7 +239,7 @@ Public Class frmCP
         ActualPoint = Math.Min(Math.Max(ActualPoint + Schritt, Erster), Letzter)
         Dim Koordinate() As Decimal
         If PointNames Is Nothing Then
-            Koordinate = {Holes(ActualPoint).X, Holes(ActualPoint).Y, Holes(ActualPoint).Z}
+            Koordinate = {Holes(ActualPoint).X * ExcellonScale, Holes(ActualPoint).Y * ExcellonScale, Holes(ActualPoint).Z}
         Else
             Koordinate = {Point(0, ActualPoint), Point(1, ActualPoint), Point(2, ActualPoint)}
         End If
