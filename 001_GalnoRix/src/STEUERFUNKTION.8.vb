@@ -7,9 +7,10 @@ Partial Module STEUERFUNKTION
 
 #End Region 'Deklarationen
     ''' <summary>
-    ''' Turns the raw text of one channel into display text and returns it with tool and point
-    ''' offsets. strProzessorResultohneWerkzeugOffset receives the same value without them. With the
-    ''' processor off, the text in GlobalKanal is returned as is.
+    ''' Turns the raw text of one channel into display text and returns it with tool, point and
+    ''' fixture offsets (the actual row of the fixture table). strProzessorResultohneWerkzeugOffset
+    ''' receives the same value without them. With the processor off, the text in GlobalKanal is
+    ''' returned as is.
     ''' </summary>
     Public Function Prozessor(ByVal Kanal As Byte, ByVal Input As String) As String
         '!!Der PROCESSOR!!
@@ -146,7 +147,7 @@ Partial Module STEUERFUNKTION
                 ProzessorResult(Kanal) = Multiplikator(Kanal) * ValIP(Input) + Offset(Kanal)
                 ' Keeps the single-channel value plus offsets, before other channels are summed
                 ' in.
-                ProzessorResultohneKanalSummierung(Kanal) = ProzessorResult(Kanal) + AktualWerkzeugOffset(Kanal) + AktualPointOffset(Kanal)
+                ProzessorResultohneKanalSummierung(Kanal) = ProzessorResult(Kanal) + AktualWerkzeugOffset(Kanal) + AktualPointOffset(Kanal) + Fixtures(Kanal, ActualFixture)
                 'Kanalsummierung
                 For Stelle = 1 To 6
                     ' Other channels contribute their stored value from their own last run,
@@ -160,7 +161,7 @@ Partial Module STEUERFUNKTION
                 'Für "alle Werte übernehmen" Funktion
                 ProzessorResultohneWerkzeugOffset(Kanal) = ProzessorResult(Kanal)
                 'Werkzeugoffset aufaddieren
-                ProzessorResult(Kanal) += AktualWerkzeugOffset(Kanal) + AktualPointOffset(Kanal)
+                ProzessorResult(Kanal) += AktualWerkzeugOffset(Kanal) + AktualPointOffset(Kanal) + Fixtures(Kanal, ActualFixture)
 
                 ' Example: multiplier 2, input 1.5 and offset 0.1 give 3.1. Summing a channel at
                 ' 0.4 gives 3.5, which is stored as the value without offsets. A tool offset of

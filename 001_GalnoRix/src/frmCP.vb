@@ -286,6 +286,7 @@ Public Class frmCP
 
     Private Sub Werkzeug(ByVal Schritt As Integer)
         ActualTool = Math.Min(Math.Max(ActualTool + Schritt, 0), 255)
+        frmToolOffset.WerkzeugSetzen()
         frmToolOffset.FormUpdate()
         FormUpdate()
     End Sub
