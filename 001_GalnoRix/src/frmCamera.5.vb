@@ -14,8 +14,8 @@ Partial Public Class frmCamera
     Private strDescription As String
 
     'Edgefinder
-    Private VideoCircleCenter() As Double
-    Private VideoCircleRadius As Double
+    Friend VideoCircleCenter() As Double
+    Friend VideoCircleRadius As Double
     Private RememberCHPosition As Drawing.Point
     'Offsets crosshair
 
@@ -307,7 +307,7 @@ Partial Public Class frmCamera
     ''' Y, and index 0 is never read. Example: (1,0), (0,1), (-1,0) give centre (0,0) and radius 1.
     ''' Every failure resets SettingCircleStage to 0, so the point picking starts over.
     ''' </summary>
-    Private Function FindCircleCenter(ByVal Point1() As Double, ByVal Point2() As Double, ByVal Point3() As Double, Optional ByVal withwarning As Boolean = True) As Boolean
+    Friend Function FindCircleCenter(ByVal Point1() As Double, ByVal Point2() As Double, ByVal Point3() As Double, Optional ByVal withwarning As Boolean = True) As Boolean
         Dim a1 As Double, b1 As Double, a2 As Double, b2 As Double
         Dim IsHorizontalLine As Boolean = False
         Dim SlopeProblem As Boolean = False
