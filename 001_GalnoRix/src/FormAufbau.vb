@@ -1,10 +1,19 @@
 ﻿''' <summary>
 ''' Shared layout of the small windows whose designer files are missing: their captions from the
 ''' language tables and the stored settings they show, one row each in a two-column table (caption,
-''' control). A control writes its setting back as soon as it changes; a per-channel setting is
-''' written to its slot k and, where it has one, to its Temp twin as well.
+''' control). A control writes its setting back as soon as it changes. A per-channel setting is
+''' written to its slot k; where it has a Temp twin, the twin keeps the values the window opened
+''' with, as frmSystemstatus and frmProzessor keep theirs: Abbrechen sets them back, Ok and any other
+''' close take the changes into the twin.
 ''' </summary>
 Module FormAufbau
+
+    ''' <summary>Per open window: its settings with their twins, and what shows a change.</summary>
+    Private Class Fenster
+        Public ReadOnly Paare As New List(Of Array())
+        Public Anwenden As Action
+    End Class
+    Private ReadOnly Offen As New Dictionary(Of Form, Fenster)
 
     Private Function Tafel(ByVal frm As Form) As TableLayoutPanel
         For Each c As Control In frm.Controls
@@ -49,12 +58,13 @@ Module FormAufbau
     ''' <summary>Slot k of a per-channel setting; numbers are read with the invariant decimal point.</summary>
     Public Function Feld(ByVal frm As Form, ByVal Beschriftung As String, ByVal Werte As Array, ByVal Temp As Array, ByVal k As Integer) As TextBox
         Dim Typ As Type = Werte.GetType.GetElementType
+        Zwilling(frm, Werte, Temp)
         Return Feld(frm, Beschriftung, Werte.GetValue(k),
             Sub(s)
                 Dim v As Object = s
                 If Typ IsNot GetType(String) Then v = Convert.ChangeType(ValIP(s), Typ)
                 Werte.SetValue(v, k)
-                If Temp IsNot Nothing Then Temp.SetValue(v, k)
+                Geaendert(frm)
             End Sub)
     End Function
 
@@ -66,10 +76,11 @@ Module FormAufbau
     End Function
 
     Public Function Schalter(ByVal frm As Form, ByVal Beschriftung As String, ByVal Werte() As Boolean, ByVal Temp() As Boolean, ByVal k As Integer) As CheckBox
+        Zwilling(frm, Werte, Temp)
         Return Schalter(frm, Beschriftung, Werte(k),
             Sub(b)
                 Werte(k) = b
-                If Temp IsNot Nothing Then Temp(k) = b
+                Geaendert(frm)
             End Sub)
     End Function
 
@@ -84,5 +95,116 @@ Module FormAufbau
         Zeile(frm, Beschriftung, c)
         Return c
     End Function
+
+    ''' <summary>
+    ''' Slot k of a per-channel setting as a list of Eintraege; the setting is Werteliste(index), or
+    ''' the index itself without a Werteliste.
+    ''' </summary>
+    Public Function Auswahl(ByVal frm As Form, ByVal Beschriftung As String, ByVal Eintraege() As String, ByVal Werte As Array, ByVal Temp As Array, ByVal k As Integer, Optional ByVal Werteliste() As Integer = Nothing) As ComboBox
+        Zwilling(frm, Werte, Temp)
+        Dim Wert As Integer = CInt(Werte.GetValue(k))
+        If Werteliste IsNot Nothing Then Wert = Array.IndexOf(Werteliste, Wert)
+        Return Auswahl(frm, Beschriftung, Eintraege, 0, Eintraege.Length - 1, Wert,
+            Sub(i)
+                Werte.SetValue(Convert.ChangeType(If(Werteliste Is Nothing, i, Werteliste(i)), Werte.GetType.GetElementType), k)
+                Geaendert(frm)
+            End Sub)
+    End Function
+
+    ''' <summary>The texts von..bis of a language table, as the entries of a list.</summary>
+    Public Function Eintraege(ByVal Texte() As String, ByVal von As Integer, ByVal bis As Integer) As String()
+        Dim e(bis - von) As String
+        Array.Copy(Texte, von, e, 0, e.Length)
+        Return e
+    End Function
+
+    ''' <summary>Slot k of a per-channel colour: a button in that colour that opens the colour dialog.</summary>
+    Public Function Farbe(ByVal frm As Form, ByVal Beschriftung As String, ByVal Werte() As Color, ByVal Temp() As Color, ByVal k As Integer) As Button
+        Zwilling(frm, Werte, Temp)
+        Dim b As New Button With {.Width = 160, .BackColor = If(Werte(k).IsEmpty, SystemColors.Control, Werte(k))}
+        AddHandler b.Click,
+            Sub()
+                Using d As New ColorDialog With {.Color = b.BackColor}
+                    If d.ShowDialog(frm) <> DialogResult.OK Then Exit Sub
+                    Werte(k) = d.Color
+                    b.BackColor = d.Color
+                    Geaendert(frm)
+                End Using
+            End Sub
+        Zeile(frm, Beschriftung, b)
+        Return b
+    End Function
+
+    ''' <summary>
+    ''' The channel choice of a window: the texts Index+1..Index+Anzahl under the caption Texte(Index).
+    ''' Choosing a channel sets it and builds the window's rows anew for it.
+    ''' </summary>
+    Public Function Kanalwahl(ByVal frm As Form, ByVal Texte() As String, ByVal Index As Integer, ByVal Anzahl As Integer, ByVal Kanal As Integer, ByVal Setzen As Action(Of Integer), ByVal Aufbauen As Action) As ComboBox
+        Return Auswahl(frm, Texte(Index), Texte, Index + 1, Index + Anzahl, Kanal - 1,
+            Sub(i)
+                Setzen(i + 1)
+                frm.BeginInvoke(Sub() Neu(frm, Aufbauen))
+            End Sub)
+    End Function
+
+    ''' <summary>Builds the rows of an open window anew (for another channel); the twins stay as they were.</summary>
+    Public Sub Neu(ByVal frm As Form, ByVal Aufbauen As Action)
+        Dim p As TableLayoutPanel = Tafel(frm)
+        frm.Controls.Remove(p)
+        p.Dispose()
+        Aufbauen()
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the twin of a per-channel setting: the first time a window shows the setting, the twin
+    ''' takes the values of all channels; when the window closes, it takes them again.
+    ''' </summary>
+    Public Sub Zwilling(ByVal frm As Form, ByVal Werte As Array, ByVal Temp As Array)
+        Dim f As Fenster = Nothing
+        If Not Offen.TryGetValue(frm, f) Then
+            f = New Fenster
+            Offen.Add(frm, f)
+            AddHandler frm.FormClosed,
+                Sub()
+                    For Each Paar As Array() In f.Paare
+                        Array.Copy(Paar(0), Paar(1), Paar(0).Length)
+                    Next
+                    Offen.Remove(frm)
+                End Sub
+        End If
+        If Temp Is Nothing OrElse f.Paare.Exists(Function(Paar) Paar(0) Is Werte) Then Exit Sub
+        Array.Copy(Werte, Temp, Werte.Length)
+        f.Paare.Add({Werte, Temp})
+    End Sub
+
+    ''' <summary>Shows a changed setting where the program reads it (the window's Anwenden).</summary>
+    Private Sub Geaendert(ByVal frm As Form)
+        Dim f As Fenster = Nothing
+        If Offen.TryGetValue(frm, f) AndAlso f.Anwenden IsNot Nothing Then f.Anwenden()
+    End Sub
+
+    ''' <summary>
+    ''' The Ok and Abbrechen buttons of a window whose settings have twins: Ok closes and keeps the
+    ''' changes, Abbrechen sets every setting back to its twin and closes. Anwenden shows a changed
+    ''' setting where the program reads it; it runs after each change and after Abbrechen.
+    ''' </summary>
+    Public Sub OkAbbrechen(ByVal frm As Form, ByVal Ok As String, ByVal Abbrechen As String, Optional ByVal Anwenden As Action = Nothing)
+        Zwilling(frm, Nothing, Nothing)
+        Offen(frm).Anwenden = Anwenden
+        Dim p As TableLayoutPanel = Tafel(frm)
+        Dim cmdOk As New Button With {.Text = Ok, .AutoSize = True}
+        Dim cmdAbbrechen As New Button With {.Text = Abbrechen, .AutoSize = True}
+        AddHandler cmdOk.Click, Sub() frm.Close()
+        AddHandler cmdAbbrechen.Click,
+            Sub()
+                For Each Paar As Array() In Offen(frm).Paare
+                    Array.Copy(Paar(1), Paar(0), Paar(0).Length)
+                Next
+                Geaendert(frm)
+                frm.Close()
+            End Sub
+        p.Controls.Add(cmdOk)
+        p.Controls.Add(cmdAbbrechen)
+    End Sub
 
 End Module

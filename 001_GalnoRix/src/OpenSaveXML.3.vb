@@ -1514,6 +1514,7 @@ Partial Friend Module OpenSaveXML
                 ' CByte limits the format index to 0 to 255 and throws for anything outside that
                 ' range.
                 AnalogFormatindex(CByte(Index)) = CByte(Value)
+                AnalogFormat(CByte(Index)) = AnalogFormatSource(AnalogFormatindex(CByte(Index)))
 
             Case "AnalogVREFTemp" ' Externe Referenz Spannung des AD_Wandlers
                 AnalogVREFTemp(CByte(Index)) = CDbl(Value)

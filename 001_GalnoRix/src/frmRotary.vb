@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Rotary axis settings of channel RotaryKonfKanal: rotary on/off (RotaryEnabled), degrees
-''' minutes seconds (RotaryDMSEnabled), the steps per turn (RotaryResolution, an entry of the list
-''' strfrmRotary(20..43) or the user defined RotaryUserResolution) and the multiplier RotaryFaktor.
+''' minutes seconds (RotaryDMSEnabled), the angle restarting at 360° (RotaryResetEnabled), the steps
+''' per turn (RotaryResolution, an entry of the list strfrmRotary(20..43) or the user defined
+''' RotaryUserResolution) and the multiplier RotaryFaktor. Abbrechen sets them back (FormAufbau).
 ''' </summary>
 Public Class frmRotary
     Inherits Form
@@ -9,6 +10,7 @@ Public Class frmRotary
     Private WithEvents cmbKanal As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
     Private WithEvents chkEnable As New CheckBox With {.AutoSize = True}
     Private WithEvents chkDMS As New CheckBox With {.AutoSize = True}
+    Private WithEvents chkReset As New CheckBox With {.AutoSize = True}
     Private WithEvents cmbResolution As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
     Private WithEvents txtUserResolution As New TextBox
     Private WithEvents txtFaktor As New TextBox
@@ -17,13 +19,14 @@ Public Class frmRotary
     Private Const AnzahlListe As Integer = 24
 
     Public Sub New()
-        Dim p As New TableLayoutPanel With {.ColumnCount = 2, .Dock = DockStyle.Fill, .Padding = New Padding(8)}
+        Dim p As New TableLayoutPanel With {.ColumnCount = 2, .AutoSize = True, .Dock = DockStyle.Fill, .Padding = New Padding(8)}
         For i As Integer = 0 To 3
             Beschriftung(i) = New Label With {.AutoSize = True}
         Next
-        p.Controls.AddRange(New Control() {Beschriftung(0), cmbKanal, chkEnable, chkDMS, Beschriftung(1), cmbResolution, Beschriftung(2), txtUserResolution, Beschriftung(3), txtFaktor})
+        p.Controls.AddRange(New Control() {Beschriftung(0), cmbKanal, chkEnable, chkDMS, chkReset, New Label, Beschriftung(1), cmbResolution, Beschriftung(2), txtUserResolution, Beschriftung(3), txtFaktor})
         Controls.Add(p)
-        Size = New Size(340, 220)
+        AutoSize = True
+        AutoSizeMode = AutoSizeMode.GrowAndShrink
     End Sub
 
     Private Sub frmRotary_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
@@ -34,6 +37,7 @@ Public Class frmRotary
         Beschriftung(3).Text = strfrmRotary(15)
         chkEnable.Text = strfrmRotary(14)
         chkDMS.Text = strfrmRotary(16)
+        chkReset.Text = strfrmProzessor(34) & " " & strfrmRotary(28) & "°"
         For k As Integer = 1 To 6
             cmbKanal.Items.Add(strfrmRotary(2 + k))
         Next
@@ -41,6 +45,13 @@ Public Class frmRotary
             cmbResolution.Items.Add(strfrmRotary(20 + i))
         Next
         cmbResolution.Items.Add(strfrmRotary(50))
+        Zwilling(Me, RotaryEnabled, RotaryEnabledTemp)
+        Zwilling(Me, RotaryDMSEnabled, RotaryDMSEnabledTemp)
+        Zwilling(Me, RotaryResetEnabled, RotaryResetEnabledTemp)
+        Zwilling(Me, RotaryResolution, RotaryResolutionTemp)
+        Zwilling(Me, RotaryUserResolution, RotaryUserResolutionTemp)
+        Zwilling(Me, RotaryFaktor, RotaryFaktorTemp)
+        OkAbbrechen(Me, strfrmRotary(11), strfrmRotary(12), AddressOf Zuruecksetzen)
         IsfrmRotaryLoaded = True
         FormUpdate()
     End Sub
@@ -58,6 +69,7 @@ Public Class frmRotary
         cmbKanal.SelectedIndex = k - 1
         chkEnable.Checked = RotaryEnabled(k)
         chkDMS.Checked = RotaryDMSEnabled(k)
+        chkReset.Checked = RotaryResetEnabled(k)
         cmbResolution.SelectedIndex = Math.Min(Math.Max(RotaryResolution(k), 0), AnzahlListe)
         txtUserResolution.Text = RotaryUserResolution(k).ToString(Globalization.CultureInfo.InvariantCulture)
         txtFaktor.Text = RotaryFaktor(k).ToString(Globalization.CultureInfo.InvariantCulture)
@@ -75,17 +87,25 @@ Public Class frmRotary
         FormUpdate()
     End Sub
 
+    ''' <summary>After Abbrechen: the degrees a count of every channel from its restored steps per turn.</summary>
+    Private Sub Zuruecksetzen()
+        For i As Byte = 1 To 6
+            SetRotaryResolutionValue(RotaryResolution(i), i)
+        Next
+    End Sub
+
     Private Sub cmbKanal_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbKanal.SelectedIndexChanged
         If Laden Then Exit Sub
         RotaryKonfKanal = CByte(cmbKanal.SelectedIndex + 1)
         FormUpdate()
     End Sub
 
-    Private Sub Einstellung_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles chkEnable.CheckedChanged, chkDMS.CheckedChanged, cmbResolution.SelectedIndexChanged, txtUserResolution.Validated, txtFaktor.Validated
+    Private Sub Einstellung_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles chkEnable.CheckedChanged, chkDMS.CheckedChanged, chkReset.CheckedChanged, cmbResolution.SelectedIndexChanged, txtUserResolution.Validated, txtFaktor.Validated
         If Laden Then Exit Sub
         Dim k As Byte = RotaryKonfKanal
         RotaryEnabled(k) = chkEnable.Checked
         RotaryDMSEnabled(k) = chkDMS.Checked
+        RotaryResetEnabled(k) = chkReset.Checked
         RotaryUserResolution(k) = ValIP(txtUserResolution.Text)
         RotaryFaktor(k) = ValIP(txtFaktor.Text)
         RotaryResolution(k) = cmbResolution.SelectedIndex
