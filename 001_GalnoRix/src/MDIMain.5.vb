@@ -206,7 +206,7 @@ Partial Class MDIMain
     End Sub
 
     Private Sub mnuDisplayKonfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisplayKonfig.Click
-        frmAnzKonfig.Show()
+        frmAnzKonfig.Oeffnen(DisplayKonfKanal, False)
     End Sub
 
     Private Sub mnuExcelKonfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExcelKonfig.Click

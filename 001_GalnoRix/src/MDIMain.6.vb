@@ -661,6 +661,10 @@ Partial Class MDIMain
 
     End Sub
 
+    Private Sub mnuVDKonfig_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVDKonfig.Click
+        frmAnzKonfig.Oeffnen(VirtualDisplayKonfKanal, True)
+    End Sub
+
 #End Region
 
     ''' <summary>

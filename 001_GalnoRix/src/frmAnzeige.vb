@@ -6,12 +6,14 @@ Imports LED7SegmentWU
 ''' window under an optional title line. The window takes the position a configuration file asked
 ''' for (the family's ...ByOpen arrays), keeps its position in the family's Left/Top/Width arrays
 ''' when it closes, and its slot of the family's Loaded flags tells the program whether it is open.
+''' Its context menu opens the display's configuration.
 ''' </summary>
 Public MustInherit Class frmAnzeige
     Inherits Form
 
     Public Anzeige As New LED7Segment With {.Dock = DockStyle.Fill}
     Protected lblTitel As New Label With {.Dock = DockStyle.Top, .Height = 20, .TextAlign = ContentAlignment.MiddleCenter}
+    Protected WithEvents KonfigToolStripMenuItem As New ToolStripMenuItem
     Protected ReadOnly Kanal As Byte
     Private ReadOnly Geladen(), ByOpen() As Boolean
     Private ReadOnly Lage()(), LageByOpen()() As Integer
@@ -27,6 +29,9 @@ Public MustInherit Class frmAnzeige
         Size = New Size(400, 150)
         Controls.Add(Anzeige)
         Controls.Add(lblTitel)
+        ContextMenuStrip = New ContextMenuStrip
+        ContextMenuStrip.Items.Add(KonfigToolStripMenuItem)
+        Anzeige.ContextMenuStrip = ContextMenuStrip
     End Sub
 
     Private Sub frmAnzeige_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
@@ -45,6 +50,20 @@ Public MustInherit Class frmAnzeige
     ''' <summary>Shows the reading, title, unit and colours of the window's channel.</summary>
     Public MustOverride Sub DisplayUpdate()
 
+    ''' <summary>Opens the configuration window of the window's channel.</summary>
+    Protected MustOverride Sub Konfigurieren()
+
+    Private Sub KonfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles KonfigToolStripMenuItem.Click
+        Konfigurieren()
+    End Sub
+
+    ''' <summary>Shows the current settings in every open display window.</summary>
+    Public Shared Sub AlleAktualisieren()
+        For Each f As Form In Application.OpenForms
+            If TypeOf f Is frmAnzeige Then CType(f, frmAnzeige).DisplayUpdate()
+        Next
+    End Sub
+
     ''' <summary>Fits the LED controls to the window; the digits scale with the control.</summary>
     Protected Overridable Sub Anordnen()
         Anzeige.Invalidate()
@@ -62,10 +81,10 @@ Public MustInherit Class frmAnzeige
         lblTitel.Text = If(String.IsNullOrEmpty(strTitel), Trim(Vorgabe), strTitel)
     End Sub
 
-    ''' <summary>Segment and background colour; a colour never set (Color.Empty) keeps the default.</summary>
+    ''' <summary>Segment and background colour; a colour never set (Color.Empty) shows the LED's own red on black.</summary>
     Protected Sub Faerben(ByVal Ein As Color, ByVal Hintergrund As Color)
-        If Not Ein.IsEmpty Then Anzeige.ForeColor = Ein
-        If Not Hintergrund.IsEmpty Then Anzeige.BackColor = Hintergrund
+        Anzeige.ForeColor = If(Ein.IsEmpty, Color.Red, Ein)
+        Anzeige.BackColor = If(Hintergrund.IsEmpty, Color.Black, Hintergrund)
     End Sub
 
 End Class
@@ -80,16 +99,13 @@ Public MustInherit Class frmAnzK
 
     Public ledVelocity As New LED7Segment With {.Dock = DockStyle.Bottom}
     Public WithEvents ZeroToolStripMenuItem As New ToolStripMenuItem
-    Private WithEvents KonfigToolStripMenuItem As New ToolStripMenuItem
     Private ReadOnly Texte() As String
 
     Protected Sub New(ByVal k As Byte, ByVal Texte() As String)
         MyBase.New(k, DisplayLoaded, DisplayByOpen, {DisplayLeft, DisplayTop, DisplayWidth}, {DisplayLeftByOpen, DisplayTopByOpen, DisplayWidthByOpen})
         Me.Texte = Texte
         Controls.Add(ledVelocity)
-        ContextMenuStrip = New ContextMenuStrip
-        ContextMenuStrip.Items.AddRange(New ToolStripItem() {ZeroToolStripMenuItem, KonfigToolStripMenuItem})
-        Anzeige.ContextMenuStrip = ContextMenuStrip
+        ContextMenuStrip.Items.Insert(0, ZeroToolStripMenuItem)
         ' Channels 5 and 6 have no zero line; they zero through the processor only (ZeroDecoder).
         ZeroToolStripMenuItem.Enabled = k <= 4 OrElse ProzessorEnable(k)
     End Sub
@@ -99,6 +115,7 @@ Public MustInherit Class frmAnzK
         ZeroToolStripMenuItem.Text = Texte(6)
         KonfigToolStripMenuItem.Text = Texte(8)
         Anzeige.Unitsfont = GlobalUnitsKanal(Kanal)
+        Anzeige.Units_On = WithUnits(Kanal)
         Anzeige.Stellenanzahl = DisplayDigits(Kanal)
         Anzeige.Value = GlobalKanalAngepasst(Kanal)
         ledVelocity.Visible = WithVelocity(Kanal)
@@ -118,9 +135,8 @@ Public MustInherit Class frmAnzK
         ZeroDecoder(Kanal)
     End Sub
 
-    Private Sub KonfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles KonfigToolStripMenuItem.Click
-        DisplayKonfKanal = Kanal
-        frmAnzKonfig.Show()
+    Protected Overrides Sub Konfigurieren()
+        frmAnzKonfig.Oeffnen(Kanal, False)
     End Sub
 
 End Class
@@ -138,11 +154,16 @@ Public MustInherit Class frmDreS
 
     Public Overrides Sub DisplayUpdate()
         Titel(Texte(1), DrehzahlWithTitel(Kanal), strDrehzahlTitel(Kanal), Texte(5))
+        KonfigToolStripMenuItem.Text = Trim(Texte(6))
         Anzeige.Unitsfont = If(DrehzahlWithUnits(Kanal), CShort(DrehzahlUnitFont(Kanal)), 0S)
         Anzeige.Stellenanzahl = 6
         Anzeige.Value = GlobalSensorAngepasst(Kanal)
         Faerben(DrehzahlOn_Color(Kanal), DrehzahlBackground_Color(Kanal))
         DrehzahlUpdateRequest(Kanal) = True
+    End Sub
+
+    Protected Overrides Sub Konfigurieren()
+        frmDreKonfig.Oeffnen(Kanal)
     End Sub
 
 End Class

@@ -8,10 +8,15 @@ Public Class frmVirtualDisplay1
 
     Public Overrides Sub DisplayUpdate()
         Titel(strfrmVirtualDisplay(1) & strVirtualDisplayTitel(1), VirtualDisplayWithTitel(1), strVirtualDisplayTitel(1), strfrmVirtualDisplay(5))
+        KonfigToolStripMenuItem.Text = Trim(strfrmVirtualDisplay(6))
         Anzeige.Unitsfont = If(VirtualDisplayWithUnits(1), CShort(VirtualDisplayUnitFont(1)), 0S)
         Anzeige.Value = GlobalVirtualDisplayAngepasst(1)
         Faerben(VirtualDisplayOn_Color(1), VirtualDisplayBackground_Color(1))
         VirtualDisplayUpdateRequest(1) = True
+    End Sub
+
+    Protected Overrides Sub Konfigurieren()
+        frmAnzKonfig.Oeffnen(Kanal, True)
     End Sub
 
 End Class

@@ -24,6 +24,7 @@ Namespace LED7SegmentWU
         Private mUnitsfont As Short
         Private mStellenanzahl As Integer = 7
         Private mDigitsOn As Boolean = True
+        Private mUnitsOn As Boolean = True
         Private mEinheit As Image
 
         Public Sub New()
@@ -59,6 +60,17 @@ Namespace LED7SegmentWU
             End Get
             Set(v As Boolean)
                 mDigitsOn = v
+                Invalidate()
+            End Set
+        End Property
+
+        ''' <summary>False hides the unit image (a display whose units are switched off).</summary>
+        Public Property Units_On As Boolean
+            Get
+                Return mUnitsOn
+            End Get
+            Set(v As Boolean)
+                mUnitsOn = v
                 Invalidate()
             End Set
         End Property
@@ -129,7 +141,7 @@ Namespace LED7SegmentWU
             MyBase.OnPaint(e)
             Dim h As Single = ClientSize.Height
             Dim b As Single = ClientSize.Width
-            If mEinheit IsNot Nothing Then
+            If mEinheit IsNot Nothing AndAlso mUnitsOn Then
                 ' The unit takes the lower half of the height at the right edge.
                 Dim ub As Single = mEinheit.Width * h / 2 / mEinheit.Height
                 b -= ub
