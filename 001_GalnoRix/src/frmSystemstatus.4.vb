@@ -467,13 +467,13 @@ Partial Friend Class frmSystemstatus
         ' With VB And, every test is evaluated. Firmware 3.80 gives 657; 7.80, 3.89, 3.74 and 2.99
         ' give 637.
         If Variable.FirmwareVersionMSB > 2 And Variable.FirmwareVersionLSB > 74 And Not Variable.FirmwareVersionMSB = 7 And Not Variable.FirmwareVersionLSB = 89 Then
-            Me.Width = 657
+            Me.Width = Skaliert(657)
         Else
-            Me.Width = 637
+            Me.Width = Skaliert(637)
         End If
         ' Width and height are set again on every resize, so a size the user drags to is replaced
         ' straight away.
-        Me.Height = 390
+        Me.Height = Skaliert(390, True)
     End Sub
 #End Region
 

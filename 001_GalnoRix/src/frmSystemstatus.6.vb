@@ -101,57 +101,57 @@ Partial Friend Class frmSystemstatus
             cmdMitutoyo.Visible = False
 
             cmdKanal1zero.Visible = True
-            cmdKanal1capt.Left = 532
-            cmdKanal1capt.Width = 73
+            cmdKanal1capt.Left = Skaliert(532)
+            cmdKanal1capt.Width = Skaliert(73)
 
             cmdKanal2zero.Visible = True
-            cmdKanal2capt.Left = 532
-            cmdKanal2capt.Width = 73
+            cmdKanal2capt.Left = Skaliert(532)
+            cmdKanal2capt.Width = Skaliert(73)
 
             cmdKanal3zero.Visible = True
-            cmdKanal3capt.Left = 532
-            cmdKanal3capt.Width = 73
+            cmdKanal3capt.Left = Skaliert(532)
+            cmdKanal3capt.Width = Skaliert(73)
 
             cmdKanal4zero.Visible = True
-            cmdKanal4capt.Left = 532
-            cmdKanal4capt.Width = 73
+            cmdKanal4capt.Left = Skaliert(532)
+            cmdKanal4capt.Width = Skaliert(73)
 
             cmdKanal5zero.Visible = True
-            cmdKanal5capt.Left = 532
-            cmdKanal5capt.Width = 73
+            cmdKanal5capt.Left = Skaliert(532)
+            cmdKanal5capt.Width = Skaliert(73)
 
 
             cmdKanal6zero.Visible = True
-            cmdKanal6capt.Left = 532
-            cmdKanal6capt.Width = 73
+            cmdKanal6capt.Left = Skaliert(532)
+            cmdKanal6capt.Width = Skaliert(73)
         Else
             cmdMitutoyo.Visible = True
 
 
             cmdKanal1zero.Visible = False
-            cmdKanal1capt.Left = 485
-            cmdKanal1capt.Width = 120
+            cmdKanal1capt.Left = Skaliert(485)
+            cmdKanal1capt.Width = Skaliert(120)
 
             cmdKanal2zero.Visible = False
-            cmdKanal2capt.Left = 485
-            cmdKanal2capt.Width = 120
+            cmdKanal2capt.Left = Skaliert(485)
+            cmdKanal2capt.Width = Skaliert(120)
 
             cmdKanal3zero.Visible = False
-            cmdKanal3capt.Left = 485
-            cmdKanal3capt.Width = 120
+            cmdKanal3capt.Left = Skaliert(485)
+            cmdKanal3capt.Width = Skaliert(120)
 
             cmdKanal4zero.Visible = False
-            cmdKanal4capt.Left = 485
-            cmdKanal4capt.Width = 120
+            cmdKanal4capt.Left = Skaliert(485)
+            cmdKanal4capt.Width = Skaliert(120)
 
             cmdKanal5zero.Visible = False
-            cmdKanal5capt.Left = 485
-            cmdKanal5capt.Width = 120
+            cmdKanal5capt.Left = Skaliert(485)
+            cmdKanal5capt.Width = Skaliert(120)
 
 
             cmdKanal6zero.Visible = False
-            cmdKanal6capt.Left = 485
-            cmdKanal6capt.Width = 120
+            cmdKanal6capt.Left = Skaliert(485)
+            cmdKanal6capt.Width = Skaliert(120)
             ' The enable checkboxes and the wider layout need both conditions. LSB must be above
             ' &H4A, and neither MSB = 7 nor LSB = &H59 may hold, because the inner test combines
             ' the two inequalities with And.
@@ -160,7 +160,7 @@ Partial Friend Class frmSystemstatus
                     ' The frames and the command buttons are grown or moved by adding 20 to their
                     ' current values, not by setting absolute positions. Each pass through this
                     ' branch shifts them another 20 pixels.
-                    Dim Verschiebung As Integer = 20
+                    Dim Verschiebung As Integer = Skaliert(20)
                     Dim ctl As Control
                     ckbEnableP1.Visible = True
                     ckbEnableP2.Visible = True
