@@ -97,6 +97,16 @@ Partial Class MDIMain
             Next
         Next
         CPTSeperator = String.Empty
+        ' Einheit mm und Drehachsen-Multiplikator 1, bis eine Konfiguration geladen wird; die Formate
+        ' der Analoganzeige "0", "0.0" .. "0.00000" (frmAnalog, Texte 35..40)
+        For Kanal As Integer = 1 To 6
+            optMm_checked(Kanal) = True
+            optMm_checkedOld(Kanal) = True
+            RotaryFaktor(Kanal) = 1
+        Next
+        For i As Integer = 0 To 5
+            AnalogFormatSource(i) = Replace(strfrmAnalog(35 + i), ",", ".")
+        Next
         For i As Integer = 0 To 3
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
         Next

@@ -138,16 +138,16 @@ Public Class StartTests
     <Fact>
     Public Sub Reading_ReachesItsChannelDisplayAndFollowsTheDevice()
         P.Programm.KanalAnzeigeOeffnen()
-        ' 12.34 mm in the channel's unit; a channel shows inch until its configuration says mm.
-        Assert.Equal("X0.4858 inch", P.Programm.Anzeige("X0.4858 inch"))
+        ' 12.34 mm in the channel's unit, mm from the start.
+        Assert.Equal("X12.34 mm", P.Programm.Anzeige("X12.34 mm"))
         ' Mach3 reads the channel's text from the shared memory that another process opens by name.
         Dim Mach3Sicht As New clsMemMap("GalnoRixKanal1", 256)
         Assert.False(Mach3Sicht.IsNew)
         ' The layout of writeStringAuto: the character count, then UTF-16 characters.
-        Assert.Equal("0.4858 inch", Runtime.InteropServices.Marshal.PtrToStringUni(New IntPtr(Mach3Sicht.mapAddress + 4), Mach3Sicht.readInt32(0)))
+        Assert.Equal("12.34 mm", Runtime.InteropServices.Marshal.PtrToStringUni(New IntPtr(Mach3Sicht.mapAddress + 4), Mach3Sicht.readInt32(0)))
         Mach3Sicht.close()
         P.Geraetedatei("1 A -7.5 mm")
-        Assert.Equal("-0.2953 inch", P.Programm.Anzeige("-0.2953 inch"))
+        Assert.Equal("-7.50 mm", P.Programm.Anzeige("-7.50 mm"))
         IO.File.Delete(P.Geraet)
         Assert.Equal("-----------", P.Programm.Anzeige("-----------"))
         P.Geraetedatei("1 A 12.34 mm")
