@@ -15,6 +15,8 @@ Imports System.IO
 '''   serial 1 2 3 4 5 6 7           the seven serial number bytes (default zeros)
 '''   1 A 12.34 mm                   channel 1..6, type A or B, reading, unit mm or inch,
 '''   2 B -1.2345 inch pressed       and "pressed" while its capture button is down
+'''   3 21BIT 2560 mm z1             an adapter (AdapterGruppe): QUAD, BIN6, 21BIT, ANLOG or
+'''                                  MITUTOYO, its raw data, and "z1"/"z2" while its Z inputs are on
 ''' A channel without a line is not connected.
 ''' </summary>
 Public Module MPUSBAPI
@@ -37,6 +39,9 @@ Public Module MPUSBAPI
     Private ReadOnly Wert(6) As Double
     Private ReadOnly Inch(6) As Boolean
     Private ReadOnly Taste(6) As Boolean
+    Private ReadOnly Adapter(6) As String             ' QUAD, BIN6, 21BIT, ANLOG, MITUTOYO or ""
+    Private ReadOnly Modus(6) As Byte                 ' the range of an ANLOG adapter
+    Private ReadOnly Z1(6), Z2(6) As Boolean
 
     ' Device state set by requests.
     Private Skip As Byte
@@ -67,7 +72,7 @@ Public Module MPUSBAPI
                 Return Not UsbAus                    ' still being written: keep the last contents
             End Try
             Major = 3 : Minor = 75
-            Array.Clear(Serie, 0, 7) : Array.Clear(Typ, 0, 7) : Array.Clear(Taste, 0, 7)
+            Array.Clear(Serie, 0, 7) : Array.Clear(Typ, 0, 7) : Array.Clear(Taste, 0, 7) : Array.Clear(Adapter, 0, 7)
             For Each Zeile As String In Zeilen
                 Dim t() As String = Zeile.Split("#"c)(0).Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
                 Dim K As Integer
@@ -81,7 +86,12 @@ Public Module MPUSBAPI
                             Serie(i) = Byte.Parse(t(i + 1))
                         Next
                     ElseIf Integer.TryParse(t(0), K) AndAlso K >= 1 AndAlso K <= 6 AndAlso t.Length >= 4 Then
-                        Typ(K) = Char.ToUpperInvariant(t(1)(0))
+                        Dim Art As String = t(1).ToUpperInvariant()
+                        Adapter(K) = If(Art.Length > 1, Art, "")
+                        Typ(K) = If(Art = "MITUTOYO", "C"c, If(Art.Length > 1, "A"c, Art(0)))
+                        Byte.TryParse(t(3), Modus(K))
+                        Z1(K) = Array.IndexOf(t, "z1") > 3
+                        Z2(K) = Array.IndexOf(t, "z2") > 3
                         Wert(K) = Double.Parse(t(2), CultureInfo.InvariantCulture)
                         Inch(K) = t(3).ToLowerInvariant() = "inch"
                         Taste(K) = t.Length > 4 AndAlso t(4).ToLowerInvariant() = "pressed"
@@ -97,7 +107,7 @@ Public Module MPUSBAPI
     End Function
 
     Private Function Da(ByVal K As Integer) As Boolean
-        Return Typ(K) = "A"c Or Typ(K) = "B"c
+        Return Typ(K) = "A"c Or Typ(K) = "B"c Or Typ(K) = "C"c
     End Function
 
     ''' <summary>The lowest n bits of x in reverse order.</summary>
@@ -134,7 +144,60 @@ Public Module MPUSBAPI
             V = Umkehren(T, 32)
             g(4) = CByte(V >> 24) : g(5) = CByte((V >> 16) And &HFF) : g(6) = CByte((V >> 8) And &HFF) : g(7) = CByte(V And &HFF)
         End If
+        If Adapter(K) <> "" Then g = AdapterGruppe(K)
         If Da(K) Then g(7) = g(7) Or CByte(1)
+        Return g
+    End Function
+
+    ''' <summary>
+    ''' The eight bytes of an adapter channel as the decoders of STEUERFUNKTION read them. QUAD,
+    ''' 21BIT, BIN6 and ANLOG (channel type A): g1 g2 the adapter id 55 85, 55 83, 55 8D or 55 8B;
+    ''' g3..g5 the 24 bits T bit-reversed: QUAD the count (24-bit two's complement), 21BIT the count
+    ''' (21 bits), ANLOG the converter count, BIN6 the reading in hundredths mm or half thousandths
+    ''' inch (T23 inch, T20 minus, T19..0 the value); g0 the status: bit 1 z1 and bit 0 z2 (BIN6: bit
+    ''' 0 its Z, bit 4 its encoder attached), for ANLOG the range 0..3 (the unit's place of the file).
+    ''' MITUTOYO (channel type C): the nibbles N1..N16, two a byte from g0 on, each bit-reversed, as
+    ''' TypMitutoyo reads them: N1 8 (instrument attached), N2 the Z inputs, N7 the sign (8 minus),
+    ''' N8..N13 six digits, N14 the decimals (2 mm, 4 inch), N15 the unit (1 inch), N16 1 the id.
+    ''' </summary>
+    Private Function AdapterGruppe(ByVal K As Integer) As Byte()
+        Dim g(7) As Byte
+        Dim n As Long = CLng(Math.Round(Wert(K)))
+        Dim T As Long
+        Select Case Adapter(K)
+            Case "QUAD" : T = n And &HFFFFFFL : g(2) = &H85
+            Case "21BIT" : T = n And &H1FFFFFL : g(2) = &H83
+            Case "ANLOG" : T = n And &HFFFFFFL : g(2) = &H8B
+            Case "BIN6"
+                T = CLng(Math.Round(Math.Abs(Wert(K)) * If(Inch(K), 2000, 100))) And &HFFFFFL
+                If Inch(K) Then T = T Or &H800000L
+                If Wert(K) < 0 Then T = T Or &H100000L
+                g(2) = &H8D
+            Case "MITUTOYO"
+                Dim Nibble(16) As Long
+                Nibble(1) = 8
+                Nibble(2) = If(Z1(K), 4, 0) Or If(Z2(K), 8, 0)
+                Nibble(7) = If(Wert(K) < 0, 8, 0)
+                Nibble(14) = If(Inch(K), 4, 2)
+                Dim Ziffern As Long = CLng(Math.Round(Math.Abs(Wert(K)) * 10 ^ Nibble(14)))
+                For i As Integer = 13 To 8 Step -1
+                    Nibble(i) = Ziffern Mod 10 : Ziffern \= 10
+                Next
+                Nibble(15) = If(Inch(K), 1, 0)
+                Nibble(16) = 1
+                For j As Integer = 0 To 7
+                    g(j) = CByte(Umkehren((Nibble(2 * j + 2) << 4) Or Nibble(2 * j + 1), 8))
+                Next
+                Return g
+        End Select
+        Dim V As Long = Umkehren(T, 24)
+        g(1) = &H55
+        g(3) = CByte(V >> 16) : g(4) = CByte((V >> 8) And &HFF) : g(5) = CByte(V And &HFF)
+        Select Case Adapter(K)
+            Case "ANLOG" : g(0) = Modus(K)
+            Case "BIN6" : g(0) = CByte(If(Z1(K), &H11, &H10))
+            Case Else : g(0) = CByte(If(Z1(K), 2, 0) Or If(Z2(K), 1, 0))
+        End Select
         Return g
     End Function
 
@@ -154,9 +217,9 @@ Public Module MPUSBAPI
             Case &H46, &H48
                 For K As Integer = 1 To 6
                     If d(0) = &H46 Then
-                        r.Add(CByte(If(Typ(K) = "A"c, 24, If(Typ(K) = "B"c, 32, 255))))
+                        r.Add(CByte(If(Typ(K) = "A"c, 24, If(Typ(K) = "B"c, 32, If(Typ(K) = "C"c, 64, 255)))))
                     Else
-                        r.Add(CByte(If(Typ(K) = "A"c, 48, If(Typ(K) = "B"c, 28, 0))))
+                        r.Add(CByte(If(Typ(K) = "A"c, 48, If(Typ(K) = "B"c, 28, If(Typ(K) = "C"c, 64, 0)))))
                     End If
                 Next
                 If d(0) = &H46 Then r.Add(6)
