@@ -189,7 +189,8 @@ l1:
         ' with a 500 ms balloon tip.
         If IsRunningMinimized Then
             If IsLaunching Then
-                Me.Visible = False
+                ' Only when still shown: under Mono hiding a hidden, minimised window raises Resize again
+                If Me.Visible Then Me.Visible = False
                 Me.WindowState = FormWindowState.Minimized
                 Me.ShowInTaskbar = False
                 NotifyIcon1.Visible = True
@@ -200,7 +201,7 @@ l1:
         ' Any later minimise also hides the window and leaves only the tray icon.
         If IsRunningMinimized Then
             If Me.WindowState = FormWindowState.Minimized Then
-                Me.Visible = False
+                If Me.Visible Then Me.Visible = False
                 NotifyIcon1.Visible = True
             End If
         End If

@@ -247,7 +247,8 @@ Partial Friend Class MDIMain
         ' Command() returns "" when there are no arguments, and VB treats Nothing as equal to ""
         ' for strings. So a file is opened only when one is passed on the command line.
         If Command() <> Nothing Then
-            OpenFile(Command())
+            ' Mono keeps the quotes around a path with spaces in Command(); the path is taken without them
+            OpenFile(Replace(Command(), Chr(34), ""))
         End If
 
         SkipChannelSet = True

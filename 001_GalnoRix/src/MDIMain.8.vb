@@ -1,13 +1,12 @@
 Partial Class MDIMain
     Inherits System.Windows.Forms.Form
 
-    Private LoadLaeuft As Boolean
     Private TaskbarWert As Boolean = True
 
     ''' <summary>
-    ''' Mono creates the window anew when ShowInTaskbar changes while the window exists; from inside
-    ''' Load that raises Load again on a second window. While Load runs the value is only kept, and
-    ''' it is set once Load has finished.
+    ''' Mono creates the window anew when ShowInTaskbar changes while the window exists; that raises
+    ''' Load again on a second window and never Shown, where the poll starts. The value is applied
+    ''' only while the window does not exist yet; afterwards it is only kept.
     ''' </summary>
     Public Shadows Property ShowInTaskbar() As Boolean
         Get
@@ -15,19 +14,9 @@ Partial Class MDIMain
         End Get
         Set(ByVal value As Boolean)
             TaskbarWert = value
-            If Not LoadLaeuft Then MyBase.ShowInTaskbar = value
+            If Not IsHandleCreated Then MyBase.ShowInTaskbar = value
         End Set
     End Property
-
-    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
-        LoadLaeuft = True
-        Try
-            MyBase.OnLoad(e)
-        Finally
-            LoadLaeuft = False
-        End Try
-        MyBase.ShowInTaskbar = TaskbarWert
-    End Sub
 
     ''' <summary>
     ''' The poll and sample loops end only through ExitThread, as in InitialisierenSys; when the
