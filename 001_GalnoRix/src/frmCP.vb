@@ -138,7 +138,7 @@ Public Class frmCP
     End Sub
 
     Private Sub txtValue_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtValue.TextChanged
-        If Not Laden Then ValueToBeSet(CPKonfKanal) = CDecIP(txtValue.Text)
+        If Not Laden Then ValueToBeSet(CPKonfKanal) = ValIP(txtValue.Text)
     End Sub
 
     Public Sub cmdIncAbs_Click(ByVal sender As Object, ByVal e As EventArgs)
