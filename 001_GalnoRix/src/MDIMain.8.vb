@@ -99,6 +99,13 @@ Partial Class MDIMain
         WifiSamplePause = WifiSamplePauseGetRegistry()
         If WifiSamplePause = 255 Then WifiSamplePause = 15         ' kein gültiger Wert gespeichert
 
+        ' Stellen der Kanalanzeigen, bis ein Decoder sie setzt: ein nie gelesener Kanal zeigt seine
+        ' Striche; der Oberschlitten folgt Kanal 1, bis ihm ein Kanal zugeordnet wird
+        For Kanal As Integer = 1 To 6
+            DisplayDigits(Kanal) = 7
+        Next
+        ChannelAssignmentOSA = 1
+
         MyNetworkProperties = My.Forms.frmWiFiSettings.GetNetworkProperties()
     End Sub
 
