@@ -10,7 +10,7 @@ Partial Friend Class MDIMain
     ' ***** USB Device **********************************************************************************************************
     Public Sub DisableEmulator()
         If Variable.IsfrmEmulatorLoaded Then
-            Me.Close()
+            frmEmulator.Close()
         End If
         Variable.EmulatorDisabled = True                            ' ignore the emulator menu pushes
         Variable.EmulatorMode = False
@@ -19,6 +19,7 @@ Partial Friend Class MDIMain
 
     Public Sub EnableEmulator()
         Variable.EmulatorDisabled = False
+        Me.mnuVirtualInterface.Visible = True
     End Sub
     ' ##### Ende USB Device ******************************************************************************************************
 
@@ -65,6 +66,9 @@ Partial Friend Class MDIMain
         Catch
             MsgBox(Variable.strMDIMain(153), MsgBoxStyle.Information)
         End Try
+        ' Emulator: der in der Registry gespeicherte Zustand (? > Emulator)
+        Me.mnuEmulator.Checked = (EmulatorEnabled() = "1")
+        If Me.mnuEmulator.Checked Then EnableEmulator() Else DisableEmulator()
 
         ' ##### ------+++++++------+++++++------+++++++------+++++++------+++++++------+++++++------+++++++------+++++++------
 

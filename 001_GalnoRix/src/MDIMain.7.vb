@@ -300,6 +300,7 @@ Partial Class MDIMain
         ' The checkmark is flipped first, so the registry receives the new state.
         mnuEmulator.Checked = Not mnuEmulator.Checked
         EmulatorEnabledSetRegistry(mnuEmulator.Checked)
+        If mnuEmulator.Checked Then EnableEmulator() Else DisableEmulator()
     End Sub
 
     Private Sub ClientEventsHandler_Connected(ByVal IP As String, ByVal Port As UShort) Handles ClientEventsHandler.Connected

@@ -92,6 +92,12 @@ Partial Module STEUERFUNKTION
         'Prozessor
         For Kanal = 1 To MAX_KANAELE
 
+            ' Virtuelles Interface: ein zugeschalteter virtueller Messschieber liefert den Kanal in mm
+            If EmulatorMode And VCConnected(Kanal) Then
+                GlobalKanal(Kanal) = VirtualCaliper(Kanal).ToString("0.00", Globalization.CultureInfo.InvariantCulture) & " mm"
+                GlobalUnitsKanal(Kanal) = 1
+            End If
+
             ' A channel reading containing "N.C" skips multiplier and offset, and the raw text
             ' goes straight to the output string.
             If InStr(GlobalKanal(Kanal), "N.C") > 0 Then
@@ -200,7 +206,7 @@ Partial Module STEUERFUNKTION
 
             ' Applied after formatting, so a missing channel or a USB loss without WiFi always
             ' overrides the formatted text.
-            If InStr(strMessage, "N.C") > 0 Or (USB.Fehler > 0 And WifiConnected = False) Then
+            If InStr(strMessage, "N.C") > 0 Or (USB.Fehler > 0 And WifiConnected = False And Not (EmulatorMode And VCConnected(Kanal))) Then
 
                 GlobalKanalAngepasst(Kanal) = "-----------"
                 ChannelConnected(Kanal) = False
@@ -671,7 +677,8 @@ Partial Module STEUERFUNKTION
             'Anzeige ausschalten
             For Kanal = 1 To MAX_KANAELE
                 OutputText(Kanal) = "Disconnected"
-                GlobalSensor(Kanal) = "Disconnected"
+                ' Im Emulator zeigen die Drehzahlsensoren die Werte des Virtuellen Interface
+                If Not EmulatorMode Then GlobalSensor(Kanal) = "Disconnected"
             Next
 
         End If

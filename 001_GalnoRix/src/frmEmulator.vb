@@ -1,6 +1,8 @@
 ''' <summary>
 ''' Virtual interface: while it is open (EmulatorMode, set by MDIMain before Show), the speed
-''' sensors 1 and 2 read the tachometer values entered here (STEUERFUNKTION.9).
+''' sensors 1 and 2 read the tachometer values entered here (STEUERFUNKTION.9), and a channel whose
+''' virtual caliper has a value shows it in mm (VirtualCaliper, VCConnected; an empty field is a
+''' caliper not connected).
 ''' </summary>
 Friend Class frmEmulator
     Inherits System.Windows.Forms.Form
@@ -9,6 +11,14 @@ Friend Class frmEmulator
         Me.Text = strMDIMain(23)
         Feld(Me, strfrmEmulator(1) & " 1", VirtualTachometer, Nothing, 1)
         Feld(Me, strfrmEmulator(1) & " 2", VirtualTachometer, Nothing, 2)
+        For k As Integer = 1 To 6
+            Dim Kanal As Integer = k
+            Feld(Me, Replace(strMDIMain(42 + k), "&", ""), If(VCConnected(k), CObj(VirtualCaliper(k)), ""),
+                 Sub(s)
+                     VCConnected(Kanal) = Trim(s) <> ""
+                     VirtualCaliper(Kanal) = ValIP(s)
+                 End Sub)
+        Next
         IsfrmEmulatorLoaded = True
     End Sub
 
