@@ -500,6 +500,12 @@ Partial Module STEUERFUNKTION
             DisplayUpdateRequest(6) = False
         End If
 
+        ' Virtuelle Anzeigen: der angepasste Text ihres Kanals, mit eigenem Titel, eigener Einheit und Farbe
+        For Kanal = 1 To MAX_KANAELE
+            GlobalVirtualDisplayAngepasst(Kanal) = GlobalKanalAngepasst(Kanal)
+        Next
+        If VirtualDisplayLoaded(1) AndAlso frmVirtualDisplay1.Anzeige.Value <> GlobalVirtualDisplayAngepasst(1) Then frmVirtualDisplay1.Anzeige.Value = GlobalVirtualDisplayAngepasst(1)
+
         MDIMain.MyIOOutputEvents.IOEventRaiser()
         MDIMain.MyPantographEvents.PantographEventRaiser()
 
