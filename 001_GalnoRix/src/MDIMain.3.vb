@@ -188,9 +188,10 @@ l1:
         ' Runs only while IsLaunching is set: the form starts hidden in the notification area,
         ' with a 500 ms balloon tip.
         If IsRunningMinimized Then
-            If IsLaunching Then
-                ' Only when still shown: under Mono hiding a hidden, minimised window raises Resize again
-                If Me.Visible Then Me.Visible = False
+            ' Once, until the tray icon shows: Mono raises Resize again for the hidden, minimised
+            ' window (when it is hidden again, when its status strip changes)
+            If IsLaunching And Not NotifyIcon1.Visible Then
+                Me.Visible = False
                 Me.WindowState = FormWindowState.Minimized
                 Me.ShowInTaskbar = False
                 NotifyIcon1.Visible = True
