@@ -188,7 +188,9 @@ l1:
         ' Runs only while IsLaunching is set: the form starts hidden in the notification area,
         ' with a 500 ms balloon tip.
         If IsRunningMinimized Then
-            If IsLaunching Then
+            ' Once, until the tray icon shows: Mono raises Resize again for the hidden, minimised
+            ' window (when it is hidden again, when its status strip changes)
+            If IsLaunching And Not NotifyIcon1.Visible Then
                 Me.Visible = False
                 Me.WindowState = FormWindowState.Minimized
                 Me.ShowInTaskbar = False
@@ -200,7 +202,7 @@ l1:
         ' Any later minimise also hides the window and leaves only the tray icon.
         If IsRunningMinimized Then
             If Me.WindowState = FormWindowState.Minimized Then
-                Me.Visible = False
+                If Me.Visible Then Me.Visible = False
                 NotifyIcon1.Visible = True
             End If
         End If
