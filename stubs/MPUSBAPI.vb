@@ -15,7 +15,9 @@ Imports System.IO
 '''   serial 1 2 3 4 5 6 7           the seven serial number bytes (default zeros)
 '''   1 A 12.34 mm                   channel 1..6, type A or B, reading, unit mm or inch,
 '''   2 B -1.2345 inch pressed       and "pressed" while its capture button is down
-''' A channel without a line is not connected.
+''' A channel without a line is not connected. A 1 on a channel's zero line (bytes 1..4, 12, 13 of the
+''' poll) zeroes it, as the device does: it reads 0 and from then on the file's reading less the one
+''' it had at the zero.
 ''' </summary>
 Public Module MPUSBAPI
 
@@ -37,6 +39,7 @@ Public Module MPUSBAPI
     Private ReadOnly Wert(6) As Double
     Private ReadOnly Inch(6) As Boolean
     Private ReadOnly Taste(6) As Boolean
+    Private ReadOnly Null(6) As Double               ' reading at the last zero: the channel shows Wert - Null
 
     ' Device state set by requests.
     Private Skip As Byte
@@ -114,20 +117,21 @@ Public Module MPUSBAPI
     ''' T23 = 1 with the count inverted for a positive reading, T23 = 0 with the count for a
     ''' negative one, 1.27/1024 mm or 0.05/1024 inch a count. Type B: g4..g7 hold T bit-reversed,
     ''' T26 mm, T25 half a thousandth, T24 minus, T23..0 six BCD digits (mm/100 or inch/1000).
-    ''' Bit 0 of g7 (T31 for B) marks fresh data.
+    ''' Bit 0 of g7 (T31 for B) marks fresh data. The reading counts from the channel's zero point.
     ''' </summary>
     Private Function Gruppe(ByVal K As Integer) As Byte()
         Dim g(7) As Byte
         Dim T, V As Long
+        Dim W As Double = Wert(K) - Null(K)
         If Typ(K) = "A"c Then
-            Dim n As Long = CLng(Math.Round(Wert(K) * 1024 / If(Inch(K), 0.05, 1.27)))
+            Dim n As Long = CLng(Math.Round(W * 1024 / If(Inch(K), 0.05, 1.27)))
             T = If(n >= 0, &H800000L Or (Not n And &H7FFFFFL), -n And &H7FFFFFL)
             V = Umkehren(T, 24)
             g(3) = CByte(V >> 16) : g(4) = CByte((V >> 8) And &HFF) : g(5) = CByte(V And &HFF)
         ElseIf Typ(K) = "B"c Then
-            Dim n As Long = CLng(Math.Round(Math.Abs(Wert(K)) * If(Inch(K), 2000, 100)))
+            Dim n As Long = CLng(Math.Round(Math.Abs(W) * If(Inch(K), 2000, 100)))
             If Inch(K) Then T = (n Mod 2) << 25 : n \= 2 Else T = 1L << 26
-            If Wert(K) < 0 Then T = T Or (1L << 24)
+            If W < 0 Then T = T Or (1L << 24)
             For i As Integer = 0 To 5
                 T = T Or ((n Mod 10) << (4 * i)) : n \= 10
             Next
@@ -144,6 +148,8 @@ Public Module MPUSBAPI
         If d(0) = &H76 Or d(0) = &H91 Then
             For K As Integer = 1 To Math.Min(6, d.Length - 8)
                 Ausgaenge(K) = d(If(K <= 4, K, K + 7))
+                ' 1 on the zero line zeroes the channel: it reads 0 and counts from there
+                If Ausgaenge(K) = 1 Then Null(K) = Wert(K)
             Next
         End If
         Select Case d(0)

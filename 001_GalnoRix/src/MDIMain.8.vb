@@ -96,7 +96,19 @@ Partial Class MDIMain
                 Texte(Kanal) = String.Empty
             Next
         Next
-        CPTSeperator = String.Empty
+        CPTSeperator = ";"                                          ' Auto-Erfassung: CSV-Spaltentrennzeichen
+        ' Startwerte, die die Fenster zeigen: Prozessorfaktor 1, Trennzeichen ".", Kanal 1 in der
+        ' Datei- und Tastaturausgabe, Auto-Erfassung zeitgesteuert 1/s, Nullimpuls 200 ms in Ticks
+        For Kanal As Integer = 1 To 6
+            Multiplikator(Kanal) = 1
+            MultiplikatorTemp(Kanal) = 1
+            ckbTz_text(Kanal) = "."
+        Next
+        FileKonfKanal = 1
+        KeyboardKonfKanal = 1
+        CPTModus = 1
+        CPTCapturePerSec = 1
+        ZeroDauer = 2000000
         For i As Integer = 0 To 3
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
         Next
