@@ -19,7 +19,8 @@ Module FormAufbau
         Return p
     End Function
 
-    Private Sub Zeile(ByVal frm As Form, ByVal Beschriftung As String, ByVal ctl As Control)
+    ''' <summary>One row: the caption (Nothing: an empty cell after the control) and the control.</summary>
+    Public Sub Zeile(ByVal frm As Form, ByVal Beschriftung As String, ByVal ctl As Control)
         Dim p As TableLayoutPanel = Tafel(frm)
         If Beschriftung Is Nothing Then
             ' No column span: Mono sizes both AutoSize columns to 0 under a spanning control.
@@ -71,6 +72,49 @@ Module FormAufbau
                 Werte(k) = b
                 If Temp IsNot Nothing Then Temp(k) = b
             End Sub)
+    End Function
+
+    ''' <summary>A row of keys: the key Texte(i) does Aktionen(i).</summary>
+    Public Function Knoepfe(ByVal frm As Form, ByVal Beschriftung As String, ByVal Texte() As String, ByVal ParamArray Aktionen() As Action) As FlowLayoutPanel
+        Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+        For i As Integer = 0 To Texte.Length - 1
+            Dim Aktion As Action = Aktionen(i)
+            Dim b As New Button With {.Text = Texte(i), .AutoSize = True}
+            AddHandler b.Click, Sub() Aktion()
+            p.Controls.Add(b)
+        Next
+        Zeile(frm, Beschriftung, p)
+        Return p
+    End Function
+
+    ''' <summary>Puts Code into the text field at its cursor and its text into slot k of Werte.</summary>
+    Public Sub Einfuegen(ByVal t As TextBox, ByVal Code As String, ByVal Werte() As String, ByVal k As Integer)
+        Dim Stelle As Integer = t.SelectionStart
+        t.Text = t.Text.Insert(Stelle, Code)
+        t.Focus()
+        t.Select(Stelle + Code.Length, 0)
+        Werte(k) = t.Text
+    End Sub
+
+    ''' <summary>
+    ''' Ok and Abbrechen of a window whose controls write their values at once. Paare holds each
+    ''' value array followed by its Temp twin: Behalten (Ok) keeps the values in the twins, otherwise
+    ''' the values of the twins come back (Abbrechen).
+    ''' </summary>
+    Public Sub Uebernehmen(ByVal Behalten As Boolean, ByVal ParamArray Paare() As Array)
+        For i As Integer = 0 To Paare.Length - 1 Step 2
+            If Behalten Then Array.Copy(Paare(i), Paare(i + 1), Paare(i).Length) Else Array.Copy(Paare(i + 1), Paare(i), Paare(i).Length)
+        Next
+    End Sub
+
+    ''' <summary>Whether a value of Paare differs from its Temp twin, i.e. was changed and not kept.</summary>
+    Public Function Geaendert(ByVal ParamArray Paare() As Array) As Boolean
+        For i As Integer = 0 To Paare.Length - 1 Step 2
+            For k As Integer = 0 To Paare(i).Length - 1
+                If Not Equals(Paare(i).GetValue(k), Paare(i + 1).GetValue(k)) Then Return True
+            Next
+        Next
+        Return False
     End Function
 
     ''' <summary>A list of the texts von..bis of a table; the setting is the selected index.</summary>

@@ -29,7 +29,7 @@ Partial Module STEUERFUNKTION
                 API.SetForegroundWindow(TargetHwnd(Kanal))
             End If
             KeyMessungsIndex(Kanal) += 1
-            SendKeys.SendWait(Ausgabetext(blnKeyPrefixEnable(Kanal), strKeyPrefix(Kanal), strKeyData(Kanal), blnKeySuffixEnable(Kanal), strKeySuffix(Kanal)))
+            SendKeys.SendWait(Ausgabetext(blnKeyPrefixEnable(Kanal), strKeyPrefix(Kanal), strKeyData(Kanal), blnKeySuffixEnable(Kanal), strKeySuffix(Kanal), KeyMessungsIndex(Kanal)))
         Finally
             KeyboardOutputBusy = False
         End Try
@@ -56,7 +56,7 @@ Partial Module STEUERFUNKTION
                 If IntoFileWriter(Kanal) Is Nothing Then IntoFileWriter(Kanal) = New IO.StreamWriter(strFileOutputPath(Kanal), True)
                 FileMessungsIndex(Kanal) += 1
                 strFileData(Kanal) = NPGlobalKanal(Kanal)
-                IntoFileWriter(Kanal).WriteLine(Ausgabetext(blnFilePrefixEnable(Kanal), strFilePrefix(Kanal), strFileData(Kanal), blnFileSuffixEnable(Kanal), strFileSuffix(Kanal)))
+                IntoFileWriter(Kanal).WriteLine(Ausgabetext(blnFilePrefixEnable(Kanal), strFilePrefix(Kanal), strFileData(Kanal), blnFileSuffixEnable(Kanal), strFileSuffix(Kanal), FileMessungsIndex(Kanal)))
                 IntoFileWriter(Kanal).Flush()
                 ST2FMeldungAngezeigt = False
                 Exit Sub
@@ -73,10 +73,11 @@ Partial Module STEUERFUNKTION
     End Sub
 
     ''' <summary>
-    ''' Prefix and suffix (when enabled) around the reading.
+    ''' Prefix and suffix (when enabled) around the reading; the commands {TIME}, {DATE} and {INDEX}
+    ''' in them (frmFileKonfig, frmKeyKonfig) become the time, date and index of the capture.
     ''' </summary>
-    Private Function Ausgabetext(ByVal MitPrefix As Boolean, ByVal Prefix As String, ByVal Daten As String, ByVal MitSuffix As Boolean, ByVal Suffix As String) As String
-        Return If(MitPrefix, Prefix, "") & Daten & If(MitSuffix, Suffix, "")
+    Private Function Ausgabetext(ByVal MitPrefix As Boolean, ByVal Prefix As String, ByVal Daten As String, ByVal MitSuffix As Boolean, ByVal Suffix As String, ByVal Index As Integer) As String
+        Return (If(MitPrefix, Prefix, "") & Daten & If(MitSuffix, Suffix, "")).Replace("{TIME}", Now.ToLongTimeString).Replace("{DATE}", Now.ToShortDateString).Replace("{INDEX}", CStr(Index))
     End Function
 
 End Module

@@ -1,4 +1,5 @@
 Imports System.Windows.Forms
+Imports System.Linq
 Imports GalnoRix
 
 Partial Public Class Programmlauf
@@ -41,6 +42,67 @@ Public Class ZeroOutputTests
         Assert.True(P.Programm.NullimpulsVorbei())
         P.Geraetedatei("1 A 13.34 mm")
         Assert.Equal("X0.0394 inch", P.Programm.Anzeige("X0.0394 inch"))
+    End Sub
+
+End Class
+
+''' <summary>
+''' The outputs of a capture (ProcessCapture) as their windows set them up: the file output of a
+''' channel and the auto capture.
+''' </summary>
+<Collection("Programmzustand")>
+Public Class CaptureOutputTests
+
+    ''' <summary>MDIMain made as the program makes it (Form_Initialisieren: language, start values).</summary>
+    Private ReadOnly Haupt As MDIMain = GalnoRix.My.MyProject.Forms.MDIMain
+
+    Private Shared Function Steuerelemente(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Steuerelemente(x)))
+    End Function
+
+    Private Shared Sub Klick(ByVal f As Form, ByVal Text As String)
+        Steuerelemente(f).OfType(Of Button).First(Function(b) b.Text = Text).PerformClick()
+    End Sub
+
+    ''' <summary>Text typed into a field, which writes it when it is left.</summary>
+    Private Shared Sub Eingabe(ByVal t As TextBox, ByVal Text As String)
+        t.Text = Text
+        GetType(Control).GetMethod("OnValidated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(t, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Channel 3 chosen in Datei > Konfiguration, its target file typed, output switched on there
+    ''' (the menu ticks with it), the index command put before the prefix, Ok: two captures give two
+    ''' lines, and Datei Beenden closes the file.
+    ''' </summary>
+    <Fact>
+    Public Sub FileOutput_SetUpInItsWindow_WritesALinePerCapture()
+        Dim Datei As String = IO.Path.GetTempFileName()
+        Dim f As Form = GalnoRix.My.MyProject.Forms.frmFileKonfig
+        f.Show()
+        Steuerelemente(f).OfType(Of ComboBox).First().SelectedIndex = 2
+        Application.DoEvents()
+        Assert.EndsWith("3", f.Text)
+        Dim Felder() As TextBox = Steuerelemente(f).OfType(Of TextBox).ToArray()
+        Dim Schalter() As CheckBox = Steuerelemente(f).OfType(Of CheckBox).ToArray()
+        Eingabe(Felder(0), Datei)
+        Schalter(0).Checked = True
+        Assert.True(Haupt.mnuFileKanal3.Checked)
+        Schalter(1).Checked = True
+        Eingabe(Felder(1), " - ")
+        Klick(f, Variable.strfrmFileKonfig(39))
+        Klick(f, Variable.strfrmFileKonfig(30))
+        Dim i As Integer = Variable.FileMessungsIndex(3)
+        Variable.NPGlobalKanal(3) = "1.50 mm"
+        STEUERFUNKTION.ProcessCapture(3)
+        STEUERFUNKTION.ProcessCapture(3)
+        f = GalnoRix.My.MyProject.Forms.frmFileKonfig
+        f.Show()
+        Klick(f, Variable.strfrmFileKonfig(28))
+        Klick(f, Variable.strfrmFileKonfig(30))
+        Haupt.mnuFileKanal3.PerformClick()
+        Assert.Equal({i + 1 & " - 1.50 mm", i + 2 & " - 1.50 mm"}, IO.File.ReadAllLines(Datei))
+        IO.File.Delete(Datei)
     End Sub
 
 End Class
