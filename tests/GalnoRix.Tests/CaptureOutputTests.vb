@@ -105,4 +105,34 @@ Public Class CaptureOutputTests
         IO.File.Delete(Datei)
     End Sub
 
+    ''' <summary>
+    ''' Auto capture of channel 2 into a CSV file with the index and channel columns: on the switch,
+    ''' a line for each capture that ProcessCapture reports and none without one; on the timer at two
+    ''' a second, a line at once and none in the next pass.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoCapture_WritesTheChosenColumnsOnSwitchAndOnTimer()
+        Dim Datei As String = IO.Path.GetTempFileName()
+        Variable.CPTWriteColumn(0) = True : Variable.CPTWriteColumn(2) = True
+        Variable.CPTModus = 3 : Variable.CPTSwitchEventEnabled(2) = True
+        Try
+            STEUERFUNKTION.CPTDateiErzeugen(Datei)
+            STEUERFUNKTION.CPTStarten(True)
+            Variable.NPGlobalKanal(2) = "1.25 mm"
+            STEUERFUNKTION.ProcessCapture(2) : STEUERFUNKTION.AutoCapture() : STEUERFUNKTION.AutoCapture()
+            Variable.NPGlobalKanal(2) = "2.5 mm"
+            STEUERFUNKTION.ProcessCapture(2) : STEUERFUNKTION.AutoCapture()
+            Variable.CPTModus = 1 : Variable.CPTCapturePerSec = 2
+            STEUERFUNKTION.CPTStarten(True)
+            STEUERFUNKTION.AutoCapture() : STEUERFUNKTION.AutoCapture()
+            STEUERFUNKTION.CPTDateiBeenden()
+            Assert.Equal({"Index;Kanal 2", "1;1.25", "2;2.5", "3;2.5"}, IO.File.ReadAllLines(Datei))
+        Finally
+            STEUERFUNKTION.CPTDateiBeenden()
+            Variable.CPTWriteColumn(0) = False : Variable.CPTWriteColumn(2) = False
+            Variable.CPTSwitchEventEnabled(2) = False
+            IO.File.Delete(Datei)
+        End Try
+    End Sub
+
 End Class
