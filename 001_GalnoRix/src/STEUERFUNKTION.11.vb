@@ -8,32 +8,41 @@ Partial Module STEUERFUNKTION
     ''' </summary>
     Public Sub SendText2Target(ByRef Stelle As Short)
         Dim Kanal As Short = Stelle
-        Dim ProzessId As Integer
         KeyboardOutputBusy = True
         Try
-            If Not blnGlobalEmulation(Kanal) Then
-                If TargetHwnd(Kanal) = 0 Then
-                    MsgBox(strfrmKeyKonfig(6) & strfrmKeyKonfig(5), MsgBoxStyle.Exclamation Or MsgBoxStyle.MsgBoxSetForeground)
-                    Exit Sub
-                End If
-                ' A window that is gone has no process. Without user32 (not Windows) no other
-                ' program's window can be reached either.
-                Try
-                    API.GetWindowThreadProcessId(TargetHwnd(Kanal), ProzessId)
-                Catch
-                End Try
-                If ProzessId = 0 Then
-                    MsgBox(strfrmKeyKonfig(4) & strfrmKeyKonfig(5), MsgBoxStyle.Exclamation Or MsgBoxStyle.MsgBoxSetForeground)
-                    Exit Sub
-                End If
-                API.SetForegroundWindow(TargetHwnd(Kanal))
-            End If
+            If Not Zielfenster(Kanal) Then Exit Sub
             KeyMessungsIndex(Kanal) += 1
             SendKeys.SendWait(Ausgabetext(blnKeyPrefixEnable(Kanal), strKeyPrefix(Kanal), strKeyData(Kanal), blnKeySuffixEnable(Kanal), strKeySuffix(Kanal), KeyMessungsIndex(Kanal)))
         Finally
             KeyboardOutputBusy = False
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Brings the target window of the channel's keyboard emulation (TargetHwnd) to the front, for
+    ''' the keyboard output and the jog keys of frmCP; with global emulation the window that has the
+    ''' focus takes the keys. False, after a message, when there is no target window.
+    ''' </summary>
+    Public Function Zielfenster(ByVal Kanal As Short) As Boolean
+        Dim ProzessId As Integer
+        If blnGlobalEmulation(Kanal) Then Return True
+        If TargetHwnd(Kanal) = 0 Then
+            MsgBox(strfrmKeyKonfig(6) & strfrmKeyKonfig(5), MsgBoxStyle.Exclamation Or MsgBoxStyle.MsgBoxSetForeground)
+            Return False
+        End If
+        ' A window that is gone has no process. Without user32 (not Windows) no other
+        ' program's window can be reached either.
+        Try
+            API.GetWindowThreadProcessId(TargetHwnd(Kanal), ProzessId)
+        Catch
+        End Try
+        If ProzessId = 0 Then
+            MsgBox(strfrmKeyKonfig(4) & strfrmKeyKonfig(5), MsgBoxStyle.Exclamation Or MsgBoxStyle.MsgBoxSetForeground)
+            Return False
+        End If
+        API.SetForegroundWindow(TargetHwnd(Kanal))
+        Return True
+    End Function
 
     ''' <summary>
     ''' File output of one capture: appends prefix, the reading (NPGlobalKanal, kept in strFileData)

@@ -3,7 +3,8 @@
 ''' (inc/abs, count direction, inch/mm, diameter mode, set value) and ZeroDecoder (zero a channel,
 ''' zero the channels marked in blnZeroAll), and step through the holes of the point collection
 ''' (HolesMode, ActualPoint, AktualPointOffset), the fixtures (ActualFixture, frmOffsets) and the
-''' tools (ActualTool, frmToolOffset). ShortCut.ShortCutDetected calls the key handlers for the
+''' tools (ActualTool, frmToolOffset); the capture key captures the channel, and the jog keys hold
+''' down keys in the keyboard emulation's target window. ShortCut.ShortCutDetected calls the key handlers for the
 ''' user's shortcuts. In shortcut mode (IsfrmCPShortCut, set by MDIMain's shortcut menu) a key
 ''' does not act but opens frmShortCut to record its shortcut (ShortCut.ProcessShortcut); the key
 ''' of a control is the UserShortCuts entry Tag / 10.
@@ -25,7 +26,7 @@ Public Class frmCP
         Tasten.Add(chkDiameter)
         Zeile(lblKanal, cmbChannel, lblAbsInc, lblUnits)
         Zeile(Taste("cmdIncAbs", 10, AddressOf cmdIncAbs_Click), Taste("cmdCount", 40, AddressOf cmdCount_Click), Taste("cmdInchmm", 50, AddressOf cmdInchmm_Click), chkDiameter)
-        Zeile(txtValue, Taste("cmdPlus", 70, AddressOf cmdPlus_Click, "+"), Taste("cmdMinus", 80, AddressOf cmdMinus_Click, "-"), Taste("cmdSet", 90, AddressOf cmdSet_Click))
+        Zeile(txtValue, Taste("cmdPlus", 70, AddressOf cmdPlus_Click, "+"), Taste("cmdMinus", 80, AddressOf cmdMinus_Click, "-"), Taste("cmdSet", 90, AddressOf cmdSet_Click), Taste("cmdCapture", 0, AddressOf cmdCapture_Click))
         Zeile(Taste("cmdZCh1", 120, AddressOf cmdZCh1_Click), Taste("cmdZCh2", 130, AddressOf cmdZCh2_Click), Taste("cmdZCh3", 140, AddressOf cmdZCh3_Click),
               Taste("cmdZCh4", 150, AddressOf cmdZCh4_Click), Taste("cmdZCh5", 160, AddressOf cmdZCh5_Click), Taste("cmdZCh6", 170, AddressOf cmdZCh6_Click), Taste("cmdZeroAll", 180, AddressOf cmdZeroAll_Click))
         Zeile(Taste("cmdHolesPrev", 200, AddressOf cmdHolesPrev_Click, "<"), Taste("cmdHoles", 210, AddressOf cmdHoles_Click), Taste("cmdHolesNext", 220, AddressOf cmdHolesNext_Click, ">"))
@@ -68,6 +69,7 @@ Public Class frmCP
         Knopf("cmdInchmm").Text = strfrmCP(17)
         Knopf("cmdSet").Text = strfrmCP(18)
         Knopf("cmdZeroAll").Text = strfrmCP(19)
+        Knopf("cmdCapture").Text = strfrmSystemstatus(18)
         chkDiameter.Text = strfrmCP(41)
         IsfrmCPLoaded = True
         FormUpdate()
@@ -289,39 +291,73 @@ Public Class frmCP
         FormUpdate()
     End Sub
 
-    ' The jog keys: no code of the program says what they move (neither the device nor the Mach3
-    ' register map has a jog command), so they only take part in the shortcut assignment.
+    ''' <summary>Captures the channel, as its capture button on the device does.</summary>
+    Public Sub cmdCapture_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ProcessCapture(CPKonfKanal)
+    End Sub
+
+    ''' <summary>
+    ''' The jog keys hold down, in the target window of the channel's keyboard emulation (Mach3 jogs
+    ''' with these keys), the cursor keys of their direction, Page Up and Page Down for Z and -Z,
+    ''' until Stop or the next jog key lets them go. KeyCodeA and KeyCodeB are the keys held, two
+    ''' on a diagonal. Keystrokes into another program need user32 (Windows).
+    ''' </summary>
+    Private Sub Joggen(ByVal A As Keys, Optional ByVal B As Keys = Keys.None)
+        cmdStop_Click(Me, EventArgs.Empty)
+        If Not Zielfenster(CPKonfKanal) Then Exit Sub
+        KeyCodeA = A
+        KeyCodeB = B
+        For Each k As Integer In {KeyCodeA, KeyCodeB}
+            If k <> 0 Then API.keybd_event(CByte(k), 0, API.KEYEVENTF_EXTENDEDKEY, 0)
+        Next
+    End Sub
+
     Public Sub cmdUL_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Up, Keys.Left)
     End Sub
 
     Public Sub cmdUp_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Up)
     End Sub
 
     Public Sub cmdUR_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Up, Keys.Right)
     End Sub
 
     Public Sub cmdZ_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.PageUp)
     End Sub
 
     Public Sub cmdLeft_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Left)
     End Sub
 
     Public Sub cmdStop_Click(ByVal sender As Object, ByVal e As EventArgs)
+        For Each k As Integer In {KeyCodeA, KeyCodeB}
+            If k <> 0 Then API.keybd_event(CByte(k), 0, API.KEYEVENTF_EXTENDEDKEY Or API.KEYEVENTF_KEYUP, 0)
+        Next
+        KeyCodeA = 0
+        KeyCodeB = 0
     End Sub
 
     Public Sub cmdRight_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Right)
     End Sub
 
     Public Sub cmdDL_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Down, Keys.Left)
     End Sub
 
     Public Sub cmdDown_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Down)
     End Sub
 
     Public Sub cmdDR_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.Down, Keys.Right)
     End Sub
 
     Public Sub cmdNegZ_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Joggen(Keys.PageDown)
     End Sub
 
 End Class
