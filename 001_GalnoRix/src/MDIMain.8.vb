@@ -85,7 +85,6 @@ Partial Class MDIMain
                 Texte(Kanal) = String.Empty
             Next
         Next
-        CPTSeperator = String.Empty
         ' Einheit mm und Drehachsen-Multiplikator 1, bis eine Konfiguration geladen wird; die Formate
         ' der Analoganzeige "0", "0.0" .. "0.00000" (frmAnalog, Texte 35..40)
         For Kanal As Integer = 1 To 6
@@ -96,6 +95,19 @@ Partial Class MDIMain
         For i As Integer = 0 To 5
             AnalogFormatSource(i) = Replace(strfrmAnalog(35 + i), ",", ".")
         Next
+        CPTSeperator = ";"                                          ' Auto-Erfassung: CSV-Spaltentrennzeichen
+        ' Startwerte, die die Fenster zeigen: Prozessorfaktor 1, Trennzeichen ".", Kanal 1 in der
+        ' Datei- und Tastaturausgabe, Auto-Erfassung zeitgesteuert 1/s, Nullimpuls 200 ms in Ticks
+        For Kanal As Integer = 1 To 6
+            Multiplikator(Kanal) = 1
+            MultiplikatorTemp(Kanal) = 1
+            ckbTz_text(Kanal) = "."
+        Next
+        FileKonfKanal = 1
+        KeyboardKonfKanal = 1
+        CPTModus = 1
+        CPTCapturePerSec = 1
+        ZeroDauer = 2000000
         For i As Integer = 0 To 3
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
         Next
