@@ -211,7 +211,7 @@ Public Class CKmenueEvents
         '-----------------------------------------------------------------------------------'
         ' sind Messergebnise vorhanden dann warnung
         '-----------------------------------------------------------------------------------'
-        If ExcelSystem.MessungsIndex(Kanal) <> 0 Then
+        If ExcelSystem.MessungsIndex(Kanal) <> NullIndex Then
 
             ' Resetting sets MessungsIndex back to NullIndex below, so the user is asked first
             ' whenever measurements were already counted. Answering No leaves every setting and
@@ -417,7 +417,7 @@ Public Class CKmenueEvents
         '-----------------------------------------------------------------------------------'
         ' sind Messergebnise vorhanden dann warnung
         '-----------------------------------------------------------------------------------'
-        If ExcelSystem.MessungsIndex(Kanal) <> 0 Then
+        If ExcelSystem.MessungsIndex(Kanal) <> NullIndex Then
 
             ' Asks the same confirmation as when setting the start cell, because the counter is
             ' reset here as well.

@@ -43,7 +43,7 @@ Module ExcelSystem
 
     Public frmExcelShow As Boolean
     Public optKanalUpdate As Boolean
-    Public Aktiverkanal As Int32
+    Public Aktiverkanal As Int32 = EinsKanal
     Public FormUpdateBusy As Boolean
     ''' <summary>
     ''' hWndXl is 0 while no instance started by OpenExcel is running.
@@ -571,10 +571,10 @@ Module ExcelSystem
 
         Err.Number = 0 ' Error object used in open code to detect workbook 
 
-        ' Resetting MessungsIndex makes each channel's next reading start again at its
-        ' Anfangszeile, overwriting earlier rows.
+        ' Resetting MessungsIndex makes each channel's next reading start again in the row below
+        ' its headers, overwriting earlier rows.
         For KanalIndex = 1 To 6
-            MessungsIndex(KanalIndex) = 0 'Messergebnisse in Excel ueberschreiben
+            MessungsIndex(KanalIndex) = NullIndex 'Messergebnisse in Excel ueberschreiben
         Next
 
     End Sub
@@ -636,13 +636,13 @@ Module ExcelSystem
         End Try
 
         If blnMessindex(Kanal) = True Then
-            ' The target row is Anfangszeile plus the number of readings already written for this
-            ' channel. For example, start row 2 with MessungsIndex 3 puts the fourth reading in
-            ' row 5. Channel, value, time and date of one reading all use that row.
+            ' The target row is Anfangszeile plus MessungsIndex, the number of this reading
+            ' (NullIndex, 1, for the first). For example, start row 2 with MessungsIndex 3 puts the
+            ' third reading in row 5. Channel, value, time and date of one reading all use that row.
             With sAktuell.Cells(Anfangszeile(Kanal) + MessungsIndex(Kanal), Messkanalspalte(Kanal))
                 .HorizontalAlignment = Excel.Constants.xlCenter
                 .VerticalAlignment = Excel.Constants.xlCenter
-                .Value = " " & strMDIMain(147) & Kanal.ToString & " (" & (MessungsIndex(Kanal) + 1).ToString & ") "
+                .Value = " " & strMDIMain(147) & Kanal.ToString & " (" & MessungsIndex(Kanal).ToString & ") "
             End With
             sAktuell.Columns(Messkanalspalte(Kanal), Type.Missing).EntireColumn.AutoFit()
         End If
@@ -758,34 +758,34 @@ Module ExcelSystem
 
 #End Region
 
-    Private Sub myExcelApp_NewWorkbook(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
+    Private Sub myExcelApp_NewWorkbook(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles myExcelApp.NewWorkbook
         ListWorkbook.Add(Wb.Name)
         AnzahlWorkbooks += 1S
     End Sub
 
-    Private Sub myExcelApp_SheetActivate(ByVal Sh As Object)
+    Private Sub myExcelApp_SheetActivate(ByVal Sh As Object) Handles myExcelApp.SheetActivate
         Call WorksheetListUpdate(CType(myExcelApp.ActiveWorkbook, Excel.Workbook).Name)
     End Sub
 
-    Private Sub myExcelApp_SheetBeforeRightClick(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range, ByRef Cancel As Boolean)
+    Private Sub myExcelApp_SheetBeforeRightClick(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range, ByRef Cancel As Boolean) Handles myExcelApp.SheetBeforeRightClick
     End Sub
 
-    Private Sub myExcelApp_SheetSelectionChange(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range)
+    Private Sub myExcelApp_SheetSelectionChange(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range) Handles myExcelApp.SheetSelectionChange
         Call WorkbookListUpdate()
         Call WorksheetListUpdate(CType(myExcelApp.ActiveWorkbook, Excel.Workbook).Name)
     End Sub
 
-    Private Sub myExcelApp_WorkbookActivate(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
+    Private Sub myExcelApp_WorkbookActivate(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles myExcelApp.WorkbookActivate
         Call WorkbookListUpdate()
     End Sub
 
-    Private Sub myExcelApp_WorkbookBeforeClose(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByRef Cancel As Boolean)
+    Private Sub myExcelApp_WorkbookBeforeClose(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByRef Cancel As Boolean) Handles myExcelApp.WorkbookBeforeClose
     End Sub
 
     Private Sub myExcelApp_WorkbookBeforeSave(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal SaveAsUI As Boolean, ByRef Cancel As Boolean)
     End Sub
 
-    Private Sub myExcelApp_WorkbookDeactivate(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
+    Private Sub myExcelApp_WorkbookDeactivate(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles myExcelApp.WorkbookDeactivate
         ' With fewer than two workbooks Excel is closed completely. CloseExcel leaves
         ' blnExcelRunning set, so it is cleared here.
         If myExcelApp.Workbooks.Count < 2 Then
@@ -795,11 +795,11 @@ Module ExcelSystem
         End If
     End Sub
 
-    Private Sub myExcelApp_WorkbookNewSheet(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal Sh As Object)
+    Private Sub myExcelApp_WorkbookNewSheet(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal Sh As Object) Handles myExcelApp.WorkbookNewSheet
         Call WorksheetListUpdate(Wb.Name)
     End Sub
 
-    Private Sub myExcelApp_WorkbookOpen(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
+    Private Sub myExcelApp_WorkbookOpen(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles myExcelApp.WorkbookOpen
         ListWorkbook.Add(Wb.Name)
         AnzahlWorkbooks += 1S
     End Sub

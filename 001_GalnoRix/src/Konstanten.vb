@@ -23,7 +23,11 @@ Module Konstanten
     Public Const VierProzessoren As Integer = 4
     Public Const AchtProzessoren As Integer = 8
 
-    Public Const NullIndex As Integer = 0
+    ''' <summary>
+    ''' MessungsIndex of a channel without readings (Anfangszellesetzen, OpenExcel): the headers stand
+    ''' in Anfangszeile, so the first reading goes one row below them (InTabelleEintragen).
+    ''' </summary>
+    Public Const NullIndex As Integer = 1
     Public Const Nix As Integer = 0
 
     ''' <summary>DisplayFixPoint off: the reading keeps its own length (WerteAktualisieren).</summary>

@@ -97,6 +97,10 @@ Partial Class MDIMain
             Next
         Next
         CPTSeperator = String.Empty
+        ' Excel: die Tabellenliste jedes Kanals (WorksheetListUpdate)
+        For Kanal As Integer = 0 To 6
+            ListWorksheet(Kanal) = New GenericList(Of String)
+        Next
         For i As Integer = 0 To 3
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
         Next

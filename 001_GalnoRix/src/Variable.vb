@@ -242,7 +242,8 @@ Module Variable
     Public MinWert_ColorTemp(6) As Color
 
     ''' <summary>
-    ''' This list is created when the module initializes. ListWorksheet below is not.
+    ''' This list is created when the module initializes, ListWorksheet below at the start
+    ''' (MDIMain.Form_Initialisieren).
     ''' </summary>
     Public ListWorkbook As New GenericList(Of String)
     Public ArbeitsWorkbook(6) As String
@@ -250,8 +251,7 @@ Module Variable
     Public WbNameMayBeChanged As Boolean
     Public lblWbUpdateRequest As Boolean
     ''' <summary>
-    ''' Every slot is Nothing until a GenericList is assigned to it. Calling a member on an
-    ''' unassigned slot throws NullReferenceException.
+    ''' The worksheet names of each channel's workbook; MDIMain.Form_Initialisieren creates the lists.
     ''' </summary>
     Public ListWorksheet(6) As GenericList(Of String)
     Public ArbeitsWorksheet(6) As String

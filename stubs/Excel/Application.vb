@@ -34,10 +34,13 @@ Namespace Microsoft.Office.Interop.Excel
         Private mWindow As SheetWindow
 
         Public Event SheetActivate(Sh As Object)
+        Public Event SheetSelectionChange(Sh As Object, Target As Range)
         Public Event SheetBeforeRightClick(Sh As Object, Target As Range, ByRef Cancel As Boolean)
         Public Event SheetBeforeDoubleClick(Sh As Object, Target As Range, ByRef Cancel As Boolean)
         Public Event WorkbookBeforeClose(Wb As Workbook, ByRef Cancel As Boolean)
         Public Event NewWorkbook(Wb As Workbook)
+        Public Event WorkbookActivate(Wb As Workbook)
+        Public Event WorkbookDeactivate(Wb As Workbook)
         Public Event WorkbookNewSheet(Wb As Workbook, Sh As Object)
         Public Event WorkbookOpen(Wb As Workbook)
 
@@ -123,18 +126,37 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Friend Sub Added(wb As Workbook)
+            Dim before = mActive
             mActive = wb
             If EnableEvents Then RaiseEvent NewWorkbook(wb)
             Fire("NewWorkbook", wb)
+            Switched(before)
             Changed()
         End Sub
 
         Friend Sub Activate(ws As Worksheet)
+            Dim before = mActive
             mActive = ws.Parent
             ws.Parent.Activate(ws)
             If EnableEvents Then RaiseEvent SheetActivate(ws)
             Fire("SheetActivate", ws)
+            Switched(before)
             Changed()
+        End Sub
+
+        ' WorkbookDeactivate for the workbook active before, WorkbookActivate for the one active now.
+        Private Sub Switched(before As Workbook)
+            If before Is mActive Then Exit Sub
+            If before IsNot Nothing AndAlso EnableEvents Then RaiseEvent WorkbookDeactivate(before)
+            If before IsNot Nothing Then Fire("WorkbookDeactivate", before)
+            If mActive IsNot Nothing AndAlso EnableEvents Then RaiseEvent WorkbookActivate(mActive)
+            If mActive IsNot Nothing Then Fire("WorkbookActivate", mActive)
+        End Sub
+
+        ' The cell chosen in the window.
+        Friend Sub SelectionChanged(target As Range)
+            If EnableEvents Then RaiseEvent SheetSelectionChange(target.Sheet, target)
+            Fire("SheetSelectionChange", target.Sheet, target)
         End Sub
 
         ' Raises SheetBeforeDoubleClick or SheetBeforeRightClick and answers the handlers' Cancel.
@@ -153,8 +175,10 @@ Namespace Microsoft.Office.Interop.Excel
                 RaiseEvent WorkbookBeforeClose(wb, cancel)
             End If
             If CBool(Fire("WorkbookBeforeClose", wb, cancel)(1)) Then Exit Sub
+            ' As in Excel, a closing workbook is deactivated while it still counts as open.
+            If mActive Is wb Then mActive = Nothing : Switched(wb)
             Workbooks.Remove(wb)
-            If mActive Is wb Then mActive = Workbooks.Last()
+            If mActive Is Nothing Then mActive = Workbooks.Last() : Switched(Nothing)
             Changed()
         End Sub
 

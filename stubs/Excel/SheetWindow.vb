@@ -109,6 +109,7 @@ Namespace Microsoft.Office.Interop.Excel
             If mSheet Is Nothing OrElse mGrid.CurrentCell Is Nothing Then Exit Sub
             mSheet.ActiveRow = mGrid.CurrentCell.RowIndex + 1
             mSheet.ActiveColumn = mGrid.CurrentCell.ColumnIndex + 1
+            mApp.SelectionChanged(Target(mGrid.CurrentCell.RowIndex, mGrid.CurrentCell.ColumnIndex))
         End Sub
 
         Private Sub mGrid_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles mGrid.CellMouseDown

@@ -29,7 +29,8 @@ Public Class OutputJobTests
 
     ''' <summary>
     ''' Excel started as the menu starts it; each capture of channel 2 goes one row further down its
-    ''' value column, coloured by channel above the upper limit (2 + 2) and below the lower (2 + 32).
+    ''' value column, from the row below the start row (the headers' row), coloured by channel above
+    ''' the upper limit (2 + 2) and below the lower (2 + 32).
     ''' </summary>
     <Fact>
     Public Sub Capture_WritesTheReadingIntoExcelRowByRowWithLimitColours()
@@ -51,8 +52,8 @@ Public Class OutputJobTests
                            STEUERFUNKTION.ProcessCapture(2)
                        Next
                        Dim Blatt As Excel.Worksheet = myExcelApp.Workbooks.Item("Book1").Worksheets.Item("Sheet2")
-                       Assert.Equal({" 12.345 ", " 5.5 ", " -0.25 "}, {Blatt.Cells(4, 3).Value, Blatt.Cells(5, 3).Value, Blatt.Cells(6, 3).Value})
-                       Assert.Equal({4, 0, 34}, {Blatt.Cells(4, 3).Interior.ColorIndex, Blatt.Cells(5, 3).Interior.ColorIndex, Blatt.Cells(6, 3).Interior.ColorIndex})
+                       Assert.Equal({" 12.345 ", " 5.5 ", " -0.25 "}, {Blatt.Cells(5, 3).Value, Blatt.Cells(6, 3).Value, Blatt.Cells(7, 3).Value})
+                       Assert.Equal({4, 0, 34}, {Blatt.Cells(5, 3).Interior.ColorIndex, Blatt.Cells(6, 3).Interior.ColorIndex, Blatt.Cells(7, 3).Interior.ColorIndex})
                    Finally
                        Variable.blnExcelAktiviert(2) = False
                        Variable.blnMesswert(2) = False
