@@ -108,6 +108,10 @@ Partial Class MDIMain
         CPTModus = 1
         CPTCapturePerSec = 1
         ZeroDauer = 2000000
+        ' Excel: die Tabellenliste jedes Kanals (WorksheetListUpdate)
+        For Kanal As Integer = 0 To 6
+            ListWorksheet(Kanal) = New GenericList(Of String)
+        Next
         For i As Integer = 0 To 3
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
         Next
