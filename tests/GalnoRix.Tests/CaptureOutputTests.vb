@@ -34,14 +34,14 @@ Public Class ZeroOutputTests
     Public Sub Capture_ZeroesTheChannelWhichThenFollowsTheDevice()
         Assert.True(P.Programm.Initialisiert(), "device not initialised")
         P.Programm.KanalAnzeigeOeffnen()
-        Assert.Equal("X0.4858 inch", P.Programm.Anzeige("X0.4858 inch"))
+        Assert.Equal("X12.34 mm", P.Programm.Anzeige("X12.34 mm"))
         P.Programm.NullenBeiErfassung()
         P.Geraetedatei("1 A 12.34 mm pressed")
-        Assert.Equal("X0.000 inch", P.Programm.Anzeige("X0.000 inch"))
+        Assert.Equal("X0.00 mm", P.Programm.Anzeige("X0.00 mm"))
         ' once the zero line is off again, 13.34 mm on the scale is 1 mm from the zero point
         Assert.True(P.Programm.NullimpulsVorbei())
         P.Geraetedatei("1 A 13.34 mm")
-        Assert.Equal("X0.0394 inch", P.Programm.Anzeige("X0.0394 inch"))
+        Assert.Equal("X1.00 mm", P.Programm.Anzeige("X1.00 mm"))
     End Sub
 
 End Class

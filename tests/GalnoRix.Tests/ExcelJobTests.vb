@@ -77,10 +77,10 @@ Public Class ExcelJobTests
         Dim K = P.Programm.Kopf()
         P.Programm.ExcelMitAnfangszelle()
         Try
-            P.Programm.Erfassen("0.4858 inch")
-            P.Programm.Erfassen("0.4858 inch")
+            P.Programm.Erfassen("12.34 mm")
+            P.Programm.Erfassen("12.34 mm")
             P.Geraetedatei("1 A -7.5 mm")
-            P.Programm.Erfassen("-0.2953 inch")
+            P.Programm.Erfassen("-7.50 mm")
             Dim T = P.Programm.Tabelle()
             Assert.Equal(String.Join("|", K(0) & K(1), K(0) & K(2), K(0) & K(3), K(0) & K(4)), T(0))
             For Each Reihe In {T(1), T(2), T(3)}
@@ -88,9 +88,9 @@ Public Class ExcelJobTests
                 Assert.Matches("^ \d\d?:\d\d:\d\d( [AP]M)? $", Zellen(2))
                 Assert.Equal("", Zellen(3))
             Next
-            Assert.Equal({" " & K(0) & " (1) ", " 0.4858 inch "}, T(1).Split("|"c).Take(2))
-            Assert.Equal({" " & K(0) & " (2) ", " 0.4858 inch "}, T(2).Split("|"c).Take(2))
-            Assert.Equal({" " & K(0) & " (3) ", " -0.2953 inch "}, T(3).Split("|"c).Take(2))
+            Assert.Equal({" " & K(0) & " (1) ", " 12.34 mm "}, T(1).Split("|"c).Take(2))
+            Assert.Equal({" " & K(0) & " (2) ", " 12.34 mm "}, T(2).Split("|"c).Take(2))
+            Assert.Equal({" " & K(0) & " (3) ", " -7.50 mm "}, T(3).Split("|"c).Take(2))
             Assert.Equal("3 3 0", T(4))
         Finally
             P.Geraetedatei("1 A 12.34 mm")
@@ -106,7 +106,7 @@ Public Class ExcelJobTests
     Public Sub ClearingTheStartCell_RemovesTheHeadersAndUnbindsTheChannel()
         P.Programm.ExcelMitAnfangszelle()
         P.Programm.AnfangszelleLoeschen()
-        P.Programm.Erfassen("0.4858 inch")
+        P.Programm.Erfassen("12.34 mm")
         Assert.Equal({"|||", "|||", "|||", "|||", "0 0 0"}, P.Programm.Tabelle())
         Assert.Equal("//False", P.Programm.ExcelBeenden())
     End Sub

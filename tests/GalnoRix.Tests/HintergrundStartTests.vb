@@ -75,9 +75,9 @@ Public Class HintergrundStartTests
             Dim Domaene As AppDomain = AppDomain.CreateDomain("GalnoRix Hintergrund", Nothing, AppDomain.CurrentDomain.SetupInformation)
             Dim Programm = CType(Domaene.CreateInstanceAndUnwrap(GetType(Programmlauf).Assembly.FullName, GetType(Programmlauf).FullName), Programmlauf)
             Assert.Equal("", Programm.HintergrundStarten(Geraet))
-            Assert.Equal("False True 1 0.4858 inch", Programm.Tray("0.4858 inch"))
+            Assert.Equal("False True 1 12.34 mm", Programm.Tray("12.34 mm"))
             Programm.TrayOeffnen()
-            Assert.Equal("True True 1 0.4858 inch", Programm.Tray("0.4858 inch"))
+            Assert.Equal("True True 1 12.34 mm", Programm.Tray("12.34 mm"))
             Assert.True(Programm.TraySchliessen(), "tray Schliessen did not end the program")
         Finally
             Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Vorher)

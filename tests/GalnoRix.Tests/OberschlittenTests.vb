@@ -62,12 +62,12 @@ Public Class OberschlittenTests
         Assert.True(P.Programm.Initialisiert(), "device not initialised")
         P.Geraetedatei("1 A 25.4 mm")
         P.Programm.OberschlittenOeffnen(30)
-        Assert.Equal("X0.5000 X0.8660", P.Programm.Oberschlitten("X0.5000 X0.8660"))
+        Assert.Equal("X12.700 X21.997", P.Programm.Oberschlitten("X12.700 X21.997"))
         P.Programm.OberschlittenXSetzen(2)
-        Assert.Equal("X2.0000 X0.8660", P.Programm.Oberschlitten("X2.0000 X0.8660"))
-        ' -0.5 inch: X moves by -1.5 x sin 30°
+        Assert.Equal("X2.000 X21.997", P.Programm.Oberschlitten("X2.000 X21.997"))
+        ' -12.7 mm: X moves by -38.1 x sin 30°
         P.Geraetedatei("1 A -12.7 mm")
-        Assert.Equal("X1.2500 -0.4330", P.Programm.Oberschlitten("X1.2500 -0.4330"))
+        Assert.Equal("-17.050 -10.999", P.Programm.Oberschlitten("-17.050 -10.999"))
         P.Geraetedatei("1 A 12.34 mm")
     End Sub
 
