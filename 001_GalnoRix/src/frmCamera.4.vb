@@ -235,7 +235,7 @@ Partial Public Class frmCamera
                 cmdKeyboard.Visible = True
                 ' The operator now types the real length of the line. The txtSetValue Enter
                 ' handler finishes the step.
-                API.SetFocus(txtSetValue.Handle)
+                txtSetValue.Focus()
                 strDescription = GalnoRix.Variable.strfrmCamera(58)
             Case 3
         End Select

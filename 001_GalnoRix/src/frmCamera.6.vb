@@ -35,7 +35,8 @@ Partial Public Class frmCamera
     Private VideoScaleLength, DistanceLength, AngleGamma As Double
 #End Region
 
-    'Die Ereignisse der Menüs und Bedienelemente (frmCamera.4/.5) einmal beim Laden verbinden
+    'Beim Laden die Ereignisse der Menüs und Bedienelemente (frmCamera.4/.5) einmal verbinden,
+    'dann die Texte und die gespeicherten Einstellungen zeigen
     Private Sub frmCamera_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         AddHandler mnuRotate.Click, AddressOf mnuRotate_Click
         AddHandler mnuFlip.Click, AddressOf mnuFlip_Click
@@ -70,6 +71,18 @@ Partial Public Class frmCamera
         AddHandler chkFollowCursor.CheckedChanged, AddressOf chkFollowCursor_CheckedChanged
         AddHandler txtOffsetX.KeyDown, AddressOf txtOffsetX_KeyDown
         AddHandler txtOffsetY.KeyDown, AddressOf txtOffsetY_KeyDown
+        IsfrmCameraLoaded = True
+        InsertStrings()
+        FormUpdate()
+    End Sub
+
+    'Kamera anhalten, die Threads (CallGrabber, ProcessBitmap) beenden und die Bilder freigeben
+    Private Sub frmCamera_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        StopCamera()
+        CameraDisposed = True
+        If BMP IsNot Nothing Then BMP.Dispose()
+        If CompressedBMP IsNot Nothing Then CompressedBMP.Dispose()
+        IsfrmCameraLoaded = False
     End Sub
 
 End Class
