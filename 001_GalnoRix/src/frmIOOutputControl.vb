@@ -468,7 +468,7 @@ Partial Public Class frmIOOutputControl
                 If Math.Abs(temp) <= Math.Abs(IOOutputZTolerance(Kanal)) Then
                     ' Refused input is not reported here. Moving focus to cmdDummy raises this
                     ' box's LostFocus, which shows the message and restores the stored value.
-                    SetFocus(cmdDummy.Handle)
+                    cmdDummy.Focus()
                     Exit Sub
                 End If
                 ' The text is normalised first and the stored number is read back from it, so the
@@ -558,7 +558,7 @@ Partial Public Class frmIOOutputControl
                 If Math.Abs(temp) >= Math.Abs(IOOutputRange(Kanal)) Then
                     ' As with the range, the message and the restore of the old text happen in
                     ' LostFocus, raised by this focus move.
-                    SetFocus(cmdDummy.Handle)
+                    cmdDummy.Focus()
                     Exit Sub
                 End If
                 .Text = STRINGFUNCTIONS.NumericString(.Text)
