@@ -69,6 +69,7 @@ Partial Friend Class MDIMain
         ' ##### ------+++++++------+++++++------+++++++------+++++++------+++++++------+++++++------+++++++------+++++++------
 
         Dim frm As frmBackground = My.Forms.frmBackground
+        frm.MdiParent = Me                      ' vor dem Fenster gesetzt: Mono macht ein geladenes Fenster nicht mehr zum MDI-Kind
         frm.Show()
         ' Centres the background form with 18 px and 70 px taken off the main window size. For
         ' example, widths 1000 and 400 give Left = 0.5 × 582 = 291.

@@ -12,8 +12,4 @@ Friend Class frmBackground
         Me.Size = New Size(400, 200)
     End Sub
 
-    Private Sub frmBackground_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.MdiParent = MDIMain
-    End Sub
-
 End Class
