@@ -158,9 +158,9 @@ Partial Class MDIMain
                 Value = 0
         End Select
 
-        ' Channels outside 1 to 6 are ignored. The four events write the same ZeroNCommand, so the
-        ' last event raised wins.
-        Select Case Kanal
+        ' Kanal is the channel whose rule fired; the output is the port its rule names (IOOutputPort
+        ' 0 to 5 for P1 to P6). The four events write the same ZeroNCommand, so the last one wins.
+        Select Case IOOutputPort(Kanal) + 1
             Case 1
                 Zero1Command = Value
             Case 2
@@ -189,7 +189,7 @@ Partial Class MDIMain
                 Value = 0
         End Select
 
-        Select Case Kanal
+        Select Case IOOutputPort(Kanal) + 1
             Case 1
                 Zero1Command = Value
             Case 2
@@ -217,7 +217,7 @@ Partial Class MDIMain
                 Value = 0
         End Select
 
-        Select Case Kanal
+        Select Case IOOutputPort(Kanal) + 1
             Case 1
                 Zero1Command = Value
             Case 2
@@ -245,7 +245,7 @@ Partial Class MDIMain
                 Value = 0
         End Select
 
-        Select Case Kanal
+        Select Case IOOutputPort(Kanal) + 1
             Case 1
                 Zero1Command = Value
             Case 2

@@ -157,18 +157,19 @@ Partial Module STEUERFUNKTION
                             If OutputValueDelta(p) >= -IOOutputZTolerance(p) And OutputValueDelta(p) <= IOOutputZTolerance(p) Then
                                 If InsideIOOutputZero(p) = False Then
                                     InsideIOOutputZero(p) = True
-                                    ' IOOutputPort is zero-based here: ports 0 to 5 are reported
-                                    ' as 1 to 6. A port of 6 or more still updates the state but
-                                    ' raises no event.
+                                    ' The event carries the channel; its handler switches the
+                                    ' output that IOOutputPort(p) names (0 to 5 for P1 to P6). A
+                                    ' port of 6 or more (X) still updates the state but raises no
+                                    ' event.
                                     If IOOutputPort(p) < 6 Then
-                                        RaiseEvent EnterZeroEvent(IOOutputPort(p) + 1)
+                                        RaiseEvent EnterZeroEvent(p)
                                     End If
                                 End If
                             Else
                                 If InsideIOOutputZero(p) = True Then
                                     InsideIOOutputZero(p) = False
                                     If IOOutputPort(p) < 6 Then
-                                        RaiseEvent LeaveZeroEvent(IOOutputPort(p) + 1)
+                                        RaiseEvent LeaveZeroEvent(p)
                                     End If
                                 End If
                             End If
@@ -179,14 +180,14 @@ Partial Module STEUERFUNKTION
                                 If InsideIOOutputRange(p) = False Then
                                     InsideIOOutputRange(p) = True
                                     If IOOutputPort(p) < 6 Then
-                                        RaiseEvent EnterRangeEvent(IOOutputPort(p) + 1)
+                                        RaiseEvent EnterRangeEvent(p)
                                     End If
                                 End If
                             Else
                                 If InsideIOOutputRange(p) = True Then
                                     InsideIOOutputRange(p) = False
                                     If IOOutputPort(p) < 6 Then
-                                        RaiseEvent LeaveRangeEvent(IOOutputPort(p) + 1)
+                                        RaiseEvent LeaveRangeEvent(p)
                                     End If
                                 End If
                             End If
