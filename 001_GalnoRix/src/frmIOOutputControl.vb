@@ -466,9 +466,10 @@ Partial Public Class frmIOOutputControl
                 ' tolerance of 0.5, entering 0.5 or -0.3 is refused, while -2 is accepted and
                 ' stored as 2.
                 If Math.Abs(temp) <= Math.Abs(IOOutputZTolerance(Kanal)) Then
-                    ' Refused input is not reported here. Moving focus to cmdDummy raises this
-                    ' box's LostFocus, which shows the message and restores the stored value.
-                    cmdDummy.Focus()
+                    ' Refused input is not reported here. Moving focus to cmdOk (the hidden cmdDummy
+                    ' takes none) raises this box's LostFocus, which shows the message and restores
+                    ' the stored value.
+                    cmdOk.Focus()
                     Exit Sub
                 End If
                 ' The text is normalised first and the stored number is read back from it, so the
@@ -558,7 +559,7 @@ Partial Public Class frmIOOutputControl
                 If Math.Abs(temp) >= Math.Abs(IOOutputRange(Kanal)) Then
                     ' As with the range, the message and the restore of the old text happen in
                     ' LostFocus, raised by this focus move.
-                    cmdDummy.Focus()
+                    cmdOk.Focus()
                     Exit Sub
                 End If
                 .Text = STRINGFUNCTIONS.NumericString(.Text)
