@@ -101,6 +101,12 @@ Partial Class MDIMain
             WifiOnline(i) = CType(Me.tsslblWifiStatus.Image, Bitmap)
         Next
 
+        ' Output Ports: von Hand geschaltet (Relais in frmIO), bis "Ein" in frmIOOutputControl eine
+        ' Ereignisregel einschaltet
+        For Kanal As Integer = 1 To 6
+            IOOutputManual(Kanal) = True
+        Next
+
         InitTrigger = 20
         InitTriggerUp = 20
         DisconnectDauer = 10000000                                  ' 1 s in Ticks
