@@ -91,7 +91,12 @@ Friend Class frmKeyboard
 
     Private Sub frmKeyboard_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Text = MDIMain.mnuOnScreenKeyboard.Text.Replace("&", "")
-        If frmKeyboardWasClosed Then Me.Location = New Point(frmKeyboardLeft, frmKeyboardTop)
+        'wo es zuletzt stand, sonst unten rechts auf dem Bildschirm
+        If frmKeyboardWasClosed Then
+            Me.Location = New Point(frmKeyboardLeft, frmKeyboardTop)
+        Else
+            Me.Location = New Point(Screen.PrimaryScreen.WorkingArea.Right - Width, Screen.PrimaryScreen.WorkingArea.Bottom - Height)
+        End If
         IsfrmKeyboardLoaded = True
     End Sub
 
