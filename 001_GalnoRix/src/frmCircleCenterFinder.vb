@@ -49,15 +49,13 @@ Friend Class frmCircleCenterFinder
                 Zahl(txtP1X, strfrmCircleCenterFinder(12), CCFP1x) AndAlso Zahl(txtP1Y, strfrmCircleCenterFinder(13), CCFP1y) AndAlso
                 Zahl(txtP2X, strfrmCircleCenterFinder(15), CCFP2x) AndAlso Zahl(txtP2Y, strfrmCircleCenterFinder(16), CCFP2y) AndAlso
                 Zahl(txtP3X, strfrmCircleCenterFinder(18), CCFP3x) AndAlso Zahl(txtP3Y, strfrmCircleCenterFinder(19), CCFP3y)) Then Exit Sub
-        ' The camera's FindCircleCenter (index 1 X, 2 Y) needs only its own result fields: it runs on
-        ' a camera window made without its constructor, which would open the capture driver, and
-        ' never shown or finalised.
-        Dim Kamera As frmCamera = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmCamera)), frmCamera)
-        GC.SuppressFinalize(Kamera)
-        If Not Kamera.FindCircleCenter({0, CCFP1x, CCFP1y}, {0, CCFP2x, CCFP2y}, {0, CCFP3x, CCFP3y}) Then Exit Sub
-        CCFxm = Kamera.VideoCircleCenter(1)
-        CCFym = Kamera.VideoCircleCenter(2)
-        CCFR = Kamera.VideoCircleRadius + CCFd / 2
+        ' The camera's FindCircleCenter (index 1 X, 2 Y), on a camera window that is never shown
+        Using Kamera As New frmCamera
+            If Not Kamera.FindCircleCenter({0, CCFP1x, CCFP1y}, {0, CCFP2x, CCFP2y}, {0, CCFP3x, CCFP3y}) Then Exit Sub
+            CCFxm = Kamera.VideoCircleCenter(1)
+            CCFym = Kamera.VideoCircleCenter(2)
+            CCFR = Kamera.VideoCircleRadius + CCFd / 2
+        End Using
         CCFGD = 2 * CCFR
         Anzeigen(txtXm, CCFxm) : Anzeigen(txtYm, CCFym)
         Anzeigen(txtGD, CCFGD) : Anzeigen(txtR, CCFR)
