@@ -102,6 +102,7 @@ Partial Class MDIMain
     End Sub
 
     Private Sub mnuWifiSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWiFiSettings.Click
+        frmWiFiSettings.MdiParent = Me             ' vor dem Fenster gesetzt: Mono macht ein geladenes Fenster nicht mehr zum MDI-Kind
         frmWiFiSettings.Show()
     End Sub
 

@@ -83,13 +83,15 @@ Partial Public Class frmWiFiSettings
 
 
     Private Sub frmWiFiSettings_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        trd.Abort()
+        If trd IsNot Nothing Then trd.Abort()          ' not started when Load ended early
         ' Clears the flag WifiSendReceive sets, in case the form closes during an exchange.
         SendReceiveIsBusy = False
     End Sub
 
     Private Sub frmWiFiSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
+        ' FormUpdate (refresh timer, DoEvents in the waits below) and chkSSID leave the window alone while it loads.
+        IsInitializing = True
         Me.MdiParent = MDIMain
 
         ButtonsEnabled(False)
@@ -171,6 +173,7 @@ Partial Public Class frmWiFiSettings
         ' This flag is picked up by the background thread, which then waits WifiInitTime seconds
         ' before requesting the result.
         Variable.WifiResultUpdateRequest = True
+        IsInitializing = False
 
     End Sub
 

@@ -20,6 +20,12 @@ Partial Public Class frmWiFiSettings
         WifiNotReadyBMP = My.Resources.Cancel16x16x256
     End Sub
 
+    ''' <summary>Disposes tmrRefresh with the window, so no FormUpdate runs on a closed one.</summary>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+
 #Region "AT text"
     ''' <summary>[0, length incl. CR LF, text, CR, LF], the layout SendArray and the 79/7C request expect.</summary>
     Private Function ATCommand2ByteArray(ByVal ATString As String) As Byte()
