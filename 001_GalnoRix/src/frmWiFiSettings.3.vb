@@ -339,6 +339,365 @@ Partial Public Class frmWiFiSettings
         ReadWifiFlashInfoAP(True)
     End Sub
 
+    '***   STATION   ***
+
+    Private Sub cmbDHCP_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDHCP.SelectedIndexChanged
+        ' Entry 0 is the static address and entry 1 DHCP, the order in which Load selects them. Any
+        ' other index leaves the stored value unchanged.
+        Select Case cmbDHCP.SelectedIndex
+            Case 0
+                WifiDHCP = False
+            Case 1
+                WifiDHCP = True
+        End Select
+    End Sub
+
+    Private Sub cmbInitTime_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbInitTime.SelectedIndexChanged
+        ' The entries are 1 s to 20 s, so index 2 gives 3 s.
+        WifiInitTime = CByte(cmbInitTime.SelectedIndex + 1)
+    End Sub
+
+    Private Sub txtIP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIP.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidAddress(txtIP.Text) Then
+                WifiIP = txtIP.Text
+            Else
+                txtIP.Text = WifiIP
+            End If
+        End If
+    End Sub
+
+    Private Sub txtIP_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIP.LostFocus
+        If IsValidAddress(txtIP.Text) Then
+            WifiIP = txtIP.Text
+        Else
+            MsgBox(strfrmWifi(510), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtIP.Text = WifiIP
+        End If
+    End Sub
+
+    Private Sub txtGateway_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtGateway.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidAddress(txtGateway.Text) Then
+                WifiGateway = txtGateway.Text
+            Else
+                txtGateway.Text = WifiGateway
+            End If
+        End If
+    End Sub
+
+    Private Sub txtGateway_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtGateway.LostFocus
+        If IsValidAddress(txtGateway.Text) Then
+            WifiGateway = txtGateway.Text
+        Else
+            MsgBox(strfrmWifi(520), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtGateway.Text = WifiGateway
+        End If
+    End Sub
+
+    Private Sub txtMask_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMask.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidAddress(txtMask.Text) Then
+                WifiMask = txtMask.Text
+            Else
+                txtMask.Text = WifiMask
+            End If
+        End If
+    End Sub
+
+    Private Sub txtMask_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMask.LostFocus
+        If IsValidAddress(txtMask.Text) Then
+            WifiMask = txtMask.Text
+        Else
+            MsgBox(strfrmWifi(530), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtMask.Text = WifiMask
+        End If
+    End Sub
+
+    Private Sub txtPort_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPort.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidPort(txtPort.Text) Then
+                WifiPort = CInt(txtPort.Text)
+            Else
+                txtPort.Text = WifiPort.ToString
+            End If
+        End If
+    End Sub
+
+    Private Sub txtPort_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPort.LostFocus
+        If IsValidPort(txtPort.Text) Then
+            WifiPort = CInt(txtPort.Text)
+        Else
+            MsgBox(strfrmWifi(540), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtPort.Text = WifiPort.ToString
+        End If
+    End Sub
+
+    Private Sub txtMAC_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMAC.KeyPress
+        ' The same rule as txtMACAP_LostFocus; an address it refuses is reverted without a message.
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidMACAddress(txtMAC.Text) AndAlso "02468aceACE".Contains(Mid(txtMAC.Text, 2, 1)) Then
+                WifiModuleMAC = txtMAC.Text
+            Else
+                txtMAC.Text = WifiModuleMAC
+            End If
+        End If
+    End Sub
+
+    Private Sub txtMAC_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMAC.LostFocus
+        If IsValidMACAddress(txtMAC.Text) Then
+            Dim GoodMACAddress As String = "02468aceACE"
+            Dim front As String = Mid(txtMAC.Text, 2, 1)
+            Dim temp As String = txtMAC.Text
+            Mid(temp, 2, 1) = "X"
+            If GoodMACAddress.Contains(front) = True Then
+                WifiModuleMAC = txtMAC.Text
+            Else
+                txtMAC.Text = WifiModuleMAC
+                MsgBox(strfrmWifi(490) & temp & vbCrLf & strfrmWifi(495), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            End If
+        Else
+            MsgBox(strfrmWifi(550), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtMAC.Text = WifiModuleMAC
+        End If
+    End Sub
+
+    Private Sub txtAPMAC_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAPMAC.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidMACAddress(txtAPMAC.Text) Then
+                WifiAPMAC = txtAPMAC.Text
+            Else
+                txtAPMAC.Text = WifiAPMAC
+            End If
+        End If
+    End Sub
+
+    Private Sub txtAPMAC_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAPMAC.LostFocus
+        If IsValidMACAddress(txtAPMAC.Text) Then
+            WifiAPMAC = txtAPMAC.Text
+        Else
+            MsgBox(strfrmWifi(550), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtAPMAC.Text = WifiAPMAC
+        End If
+    End Sub
+
+    Private Sub txtSSID_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSSID.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            WifiSSID = txtSSID.Text
+        End If
+    End Sub
+
+    Private Sub txtSSID_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSSID.LostFocus
+        WifiSSID = txtSSID.Text
+    End Sub
+
+    Private Sub txtPswd_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPswd.KeyPress
+        ' As txtPswdAP: an empty box stores no password, other invalid text is reverted.
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidPswd(txtPswd.Text) Then
+                WifiPswd = txtPswd.Text
+            Else
+                If txtPswd.Text <> "" Then
+                    txtPswd.Text = WifiPswd
+                Else
+                    WifiPswd = ""
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub txtPswd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPswd.LostFocus
+        If IsValidPswd(txtPswd.Text) Then
+            WifiPswd = txtPswd.Text
+        Else
+            If txtPswd.Text <> "" Then
+                MsgBox(strfrmWifi(500), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+                txtPswd.Text = WifiPswd
+            Else
+                WifiPswd = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub cmdStationSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdStationSet.Click
+        SetStation()
+    End Sub
+
+    Private Sub cmdGetfromModule_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGetfromModule.Click
+        ReadWifiModuleInfo()
+    End Sub
+
+    Private Sub cmdGetfromFlash_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGetfromFlash.Click
+        ReadWifiFlashInfo(True)
+    End Sub
+
+    Private Sub cmdInfoFirmware_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInfoFirmware.Click
+        WifiModuleFirmwareVersion = GetWifiModuleFirmwareVersion()
+        txtInfo.Text = WifiModuleFirmwareVersion
+    End Sub
+
+    Private Sub cmdInfoAP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInfoAP.Click
+
+        Dim Buffer As String
+        Dim Joined() As String
+        Dim IPInfo() As String
+
+        ' Initializes disables buttons and clears screen
+        ButtonsEnabled(False)
+        txtInfo.Text = ""
+        lblCurrentStatus.Text = strfrmWifi(485)
+
+        ' The access point the station is connected to: ssid, bssid, channel, rssi
+        Joined = ATFirst(ATReply("CWJAP_CUR"), "+CWJAP_CUR")
+        If Joined.Length >= 2 Then
+            IPInfo = GetWifiSTAIPInfo(True)
+            Buffer = strfrmWifi(345) & Joined(0) & " (" & Joined(1) & ")" & vbCrLf
+            Buffer &= strfrmWifi(370) & WifiPswd & vbCrLf
+            Buffer &= strfrmWifi(375) & IPInfo(0) & vbCrLf
+            Buffer &= strfrmWifi(380) & IPInfo(1) & vbCrLf
+            Buffer &= strfrmWifi(385) & IPInfo(2)
+        Else
+            Buffer = strfrmWifi(360)
+        End If
+        txtInfo.Text = Buffer
+        ButtonsEnabled(True) ' cmdInfoTCPClient and cmbHideCom enabled
+
+    End Sub
+
+    Private Sub cmdSearchNetworks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearchNetworks.Click
+
+        Dim Found As New List(Of String)
+        Dim Ecn As Integer
+        Dim Encryption As String
+
+        ButtonsEnabled(False)
+        lblCurrentStatus.Text = strfrmWifi(470)
+        dgvAvailableAP.Rows.Clear()
+
+        ' The module lists each access point in range as +CWLAP:(ecn,ssid,rssi,bssid,channel).
+        ' WifiAvailableAP keeps three entries an access point: ssid, bssid and encryption.
+        For Each v As String() In ATFind(ATLines(WifiSendReceive("AT+CWLAP", 3000)), "+CWLAP")
+            If v.Length >= 4 Then
+                Ecn = CInt(Val(v(0).TrimStart("("c)))
+                ' Encryption 0 to 4 are the texts 300 to 320 (open, WEP, WPA, WPA2, WPA/WPA2).
+                If Ecn >= 0 And Ecn <= 4 Then Encryption = strfrmWifi(300 + 5 * Ecn) Else Encryption = v(0)
+                Found.AddRange(New String() {v(1), v(3), Encryption})
+                dgvAvailableAP.Rows.Add(v(1), v(3), Encryption)
+            End If
+        Next
+        WifiAvailableAP = Found.ToArray
+
+        ButtonsEnabled(True)
+        lblCurrentStatus.Text = strfrmWifi(445)
+
+    End Sub
+
+    Private Sub cmdInsertSSID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInsertSSID.Click
+        ' The selected access point becomes the one the station joins.
+        If dgvAvailableAP.CurrentRow Is Nothing Then Exit Sub
+        WifiSSID = CStr(dgvAvailableAP.CurrentRow.Cells(0).Value)
+        WifiAPMAC = CStr(dgvAvailableAP.CurrentRow.Cells(1).Value)
+        txtSSID.Text = WifiSSID
+        txtAPMAC.Text = WifiAPMAC
+    End Sub
+
+    Private Sub dgvAvailableAP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvAvailableAP.KeyDown
+        ' Enter takes the selected row instead of moving to the next one.
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            cmdInsertSSID_Click(sender, e)
+        End If
+    End Sub
+
+    '***   ACCESS POINT   ***
+
+    Private Sub txtMACAP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMACAP.KeyPress
+        ' The same rule as txtMACAP_LostFocus; an address it refuses is reverted without a message.
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidMACAddress(txtMACAP.Text) AndAlso "02468aceACE".Contains(Mid(txtMACAP.Text, 2, 1)) Then
+                WifiMACAP = txtMACAP.Text
+            Else
+                txtMACAP.Text = WifiMACAP
+            End If
+        End If
+    End Sub
+
+    Private Sub txtIPAP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIPAP.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidAddress(txtIPAP.Text) Then
+                WifiIPAP = txtIPAP.Text
+            Else
+                txtIPAP.Text = WifiIPAP
+            End If
+        End If
+    End Sub
+
+    Private Sub txtIPAP_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIPAP.LostFocus
+        If IsValidAddress(txtIPAP.Text) Then
+            WifiIPAP = txtIPAP.Text
+        Else
+            MsgBox(strfrmWifi(510), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtIPAP.Text = WifiIPAP
+        End If
+    End Sub
+
+    Private Sub txtMaskAP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMaskAP.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidAddress(txtMaskAP.Text) Then
+                WifiMaskAP = txtMaskAP.Text
+            Else
+                txtMaskAP.Text = WifiMaskAP
+            End If
+        End If
+    End Sub
+
+    Private Sub txtMaskAP_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMaskAP.LostFocus
+        If IsValidAddress(txtMaskAP.Text) Then
+            WifiMaskAP = txtMaskAP.Text
+        Else
+            MsgBox(strfrmWifi(530), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtMaskAP.Text = WifiMaskAP
+        End If
+    End Sub
+
+    Private Sub txtStartIP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtStartIP.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidAddress(txtStartIP.Text) Then
+                WifiStartIP = txtStartIP.Text
+            Else
+                txtStartIP.Text = WifiStartIP
+            End If
+        End If
+    End Sub
+
+    Private Sub txtStartIP_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStartIP.LostFocus
+        If IsValidAddress(txtStartIP.Text) Then
+            WifiStartIP = txtStartIP.Text
+        Else
+            MsgBox(strfrmWifi(510), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtStartIP.Text = WifiStartIP
+        End If
+    End Sub
+
+    Private Sub txtEndIP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtEndIP.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsValidAddress(txtEndIP.Text) Then
+                WifiEndIP = txtEndIP.Text
+            Else
+                txtEndIP.Text = WifiEndIP
+            End If
+        End If
+    End Sub
+
+    Private Sub txtEndIP_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEndIP.LostFocus
+        If IsValidAddress(txtEndIP.Text) Then
+            WifiEndIP = txtEndIP.Text
+        Else
+            MsgBox(strfrmWifi(510), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtEndIP.Text = WifiEndIP
+        End If
+    End Sub
+
     '***   COMMON FUNCTIONS AND SUBROUTINES   ***
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click

@@ -332,8 +332,37 @@ Partial Public Class frmWiFiSettings
         If WifiDHCPServer Then Script.Add("AT+CWDHCPS_CUR=1,2880," & ATQuote(WifiStartIP) & "," & ATQuote(WifiEndIP))
         Script.Add("AT+CIPMUX=1")
         Script.Add("AT+CIPSERVER=1," & WifiPortAP)
-        Script.Add("")
+        WriteScript(Script)
+    End Sub
 
+    ''' <summary>
+    ''' Writes the station settings of the form as the init script to the flash (the lines that
+    ''' ReadWifiFlashInfo reads back) and reinitialises the module with it.
+    ''' </summary>
+    Private Sub SetStation()
+        ' The addresses count only for a static address; with DHCP the access point gives them.
+        For Each t As KeyValuePair(Of TextBox, Integer) In New Dictionary(Of TextBox, Integer) From {{txtIP, 510}, {txtGateway, 520}, {txtMask, 530}, {txtPort, 540}}
+            If Not If(t.Key Is txtPort, IsValidPort(t.Key.Text), WifiDHCP OrElse IsValidAddress(t.Key.Text)) Then
+                MsgBox(strfrmWifi(t.Value), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+                t.Key.Focus()
+                Exit Sub
+            End If
+        Next
+        WifiPort = CInt(txtPort.Text)
+        If Not WifiDHCP Then WifiIP = txtIP.Text : WifiGateway = txtGateway.Text : WifiMask = txtMask.Text
+
+        Dim Script As New List(Of String) From {"AT+CWMODE_CUR=1", "AT+CWDHCP_CUR=1," & If(WifiDHCP, 1, 0)}
+        If Not WifiDHCP Then Script.Add("AT+CIPSTA_CUR=" & ATQuote(WifiIP) & "," & ATQuote(WifiGateway) & "," & ATQuote(WifiMask))
+        If IsValidMACAddress(WifiModuleMAC) Then Script.Add("AT+CIPSTAMAC_CUR=" & ATQuote(WifiModuleMAC))
+        Script.Add("AT+CWJAP_CUR=" & ATQuote(WifiSSID) & "," & ATQuote(WifiPswd) & If(IsValidMACAddress(WifiAPMAC), "," & ATQuote(WifiAPMAC), ""))
+        Script.Add("AT+CIPMUX=1")
+        Script.Add("AT+CIPSERVER=1," & WifiPort)
+        WriteScript(Script)
+    End Sub
+
+    ''' <summary>Writes the script to the flash slots, an empty slot after it, and reinitialises the module.</summary>
+    Private Sub WriteScript(ByVal Script As List(Of String))
+        Script.Add("")
         ButtonsEnabled(False)
         For k As Integer = 0 To Script.Count - 1
             If Not (WriteString2Buffer(Script(k)) AndAlso Write2Flash(New Byte() {}, CByte(2 * k), True)) Then
