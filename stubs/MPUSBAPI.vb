@@ -15,9 +15,10 @@ Imports System.IO
 '''   serial 1 2 3 4 5 6 7           the seven serial number bytes (default zeros)
 '''   1 A 12.34 mm                   channel 1..6, type A or B, reading, unit mm or inch,
 '''   2 B -1.2345 inch pressed       and "pressed" while its capture button is down
-''' A channel without a line is not connected.
+''' A channel without a line is not connected. The WiFi module's lines (ap, modul, tcp) are read
+''' by MPUSBAPI.Wifi.vb.
 ''' </summary>
-Public Module MPUSBAPI
+Partial Public Module MPUSBAPI
 
     Public Const MP_WRITE As Integer = 0
     Public Const MP_READ As Integer = 1
@@ -89,6 +90,7 @@ Public Module MPUSBAPI
                 Catch ex As Exception                    ' a line that does not parse is left out
                 End Try
             Next
+            WifiLesen(Zeilen)                        ' the WiFi module's lines (MPUSBAPI.Wifi.vb)
             Geladen = Zeit
             UsbAus = False
         End If
@@ -164,6 +166,7 @@ Public Module MPUSBAPI
                 r.Add(CByte(If(WifiAn, &HAA, 0)))
             Case &H82, &H83
                 WifiAn = d(0) = &H82
+                WifiSchalten()
                 r.Add(d(0))
             Case &H51
                 r.Add(Skip)
@@ -201,17 +204,8 @@ Public Module MPUSBAPI
                         r.AddRange(New ArraySegment(Of Byte)(g(K), 4, 4))
                     Next
                 End If
-            ' No WiFi module sits behind this device: the requests that tunnel AT text to it get
-            ' replies of their lengths with nothing in them (no text received, flash empty).
-            Case &H78, &H7E
-                r.AddRange(New Byte(61) {})
-            Case &H79, &H7C
-                r.Add(0)
-            Case &H7A, &H7B, &H7D
-                r.AddRange(New Byte(1) {})
-            Case &H7F
-            Case &H84
-                r.AddRange(New Byte(3) {})
+            Case &H78 To &H7F, &H84                     ' the WiFi module and the flash (MPUSBAPI.Wifi.vb)
+                WifiModul(d, r)
             Case Else
                 Return Nothing
         End Select
