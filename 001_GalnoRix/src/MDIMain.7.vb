@@ -108,8 +108,8 @@ Partial Class MDIMain
 
     Public Sub WifiDisconnectUSB()
         Try
-            ' Nothing happens unless USB is open. Answering No leaves the request unset.
-            If USBOffen = True Then
+            ' Nothing happens unless the device is on USB (USB.Fehler 0). Answering No leaves the request unset.
+            If USB.Fehler = 0 Then
                 Dim response As Integer = MsgBox(strBluetooth(21), MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo)
                 If response = vbNo Then Exit Sub
                 If IsfrmBluetoothSettingsLoaded = True Then frmBluetoothSettings.Close() 'Settingsform schliessen, da es abgestürzt wäre
