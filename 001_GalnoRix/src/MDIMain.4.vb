@@ -249,6 +249,8 @@ Partial Friend Class MDIMain
         If Command() <> Nothing Then
             OpenFile(Command())
         End If
+        ' TCP/IP Client: "Auto Connect bei Programmstart", with the address of the settings file just read
+        If WifiClientAutoConnect Then frmWifiTCPClient.MyWifiClientConnect()
 
         SkipChannelSet = True
 

@@ -111,6 +111,10 @@ Partial Class MDIMain
         If WifiSamplePause = 255 Then WifiSamplePause = 15         ' kein gültiger Wert gespeichert
 
         MyNetworkProperties = My.Forms.frmWiFiSettings.GetNetworkProperties()
+
+        ' TCP/IP Client: the client's own address and port until a settings file gives others
+        WifiClientIP = myClient.IP
+        WifiClientPort = myClient.Port
     End Sub
 
 End Class

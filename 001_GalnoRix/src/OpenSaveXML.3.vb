@@ -172,6 +172,14 @@ Partial Friend Module OpenSaveXML
 
                 ' Wifi Settings
                 '######################################################################################################
+            Case "WifiClientIP"
+                WifiClientIP = Value
+            Case "WifiClientPort"
+                WifiClientPort = Value
+            Case "WifiClientAutoConnect"
+                WifiClientAutoConnect = Value
+            Case "WifiClientReAutoConnect"
+                WifiClientReAutoConnect = Value
             Case "WifiDHCP"
                 WifiDHCP = Value
             Case "WifiIP"

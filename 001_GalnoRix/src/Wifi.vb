@@ -19,11 +19,15 @@ Module Wifi
 
     ''' <summary>A new TCP connection is offered to the device link (OpenWifiDevice in TrafficManager).</summary>
     Public Sub myClientOnConnected(ByVal IP As String, ByVal Port As UShort)
+        WifiTryReconnect = False
         WifiTCPClientConnected = True
         WifiOpenRequest = True
     End Sub
 
+    ''' <summary>With "Auto Connect nach Trennung" TrafficManager connects again every 10 s from now on.</summary>
     Public Sub myClientOnDisconnected()
+        WifiReconnectTimer = Date.Now.Ticks
+        WifiTryReconnect = True
         WifiTCPClientConnected = False
         OnWifiDisconnected()
     End Sub

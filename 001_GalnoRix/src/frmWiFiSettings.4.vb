@@ -389,7 +389,7 @@ Partial Public Class frmWiFiSettings
     End Sub
 
     ''' <summary>W.X.Y.Z, each 0 to 255.</summary>
-    Private Function IsValidAddress(ByVal Address As String) As Boolean
+    Friend Shared Function IsValidAddress(ByVal Address As String) As Boolean
         If Address Is Nothing Then Return False
         Dim Parts As String() = Address.Split("."c)
         If Parts.Length <> 4 Then Return False
@@ -405,7 +405,7 @@ Partial Public Class frmWiFiSettings
         Return Address IsNot Nothing AndAlso Address Like HexPair & Replace(Space(5), " ", ":" & HexPair)
     End Function
 
-    Private Function IsValidPort(ByVal Port As String) As Boolean
+    Friend Shared Function IsValidPort(ByVal Port As String) As Boolean
         Return Port IsNot Nothing AndAlso Port <> "" AndAlso Port.Length <= 5 AndAlso Not Port Like "*[!0-9]*" AndAlso CInt(Port) <= 65535
     End Function
 

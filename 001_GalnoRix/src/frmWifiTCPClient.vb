@@ -1,6 +1,7 @@
 ''' <summary>
 ''' TCP/IP client of the WiFi link: the server address WifiClientIP and port WifiClientPort, the
-''' auto connect options, and the connection state in txtInfo.
+''' auto connect options, and the connection state in txtInfo. Save, OK and Connect take the
+''' address and port only when they are valid.
 ''' </summary>
 Public Class frmWifiTCPClient
     Inherits Form
@@ -12,16 +13,20 @@ Public Class frmWifiTCPClient
     Private WithEvents chkReAutoConnect As New CheckBox With {.AutoSize = True}
     Private WithEvents cmdConnect As New Button With {.AutoSize = True}
     Private WithEvents cmdDisconnect As New Button With {.AutoSize = True}
+    Private WithEvents cmdSave As New Button With {.AutoSize = True}
+    Private WithEvents cmdOK As New Button With {.AutoSize = True}
+    Private WithEvents tmrStatus As New Timer With {.Interval = 500}
     Private Beschriftung(2) As Label
 
     Public Sub New()
-        Dim p As New TableLayoutPanel With {.ColumnCount = 2, .Dock = DockStyle.Fill, .Padding = New Padding(8)}
+        Dim p As New TableLayoutPanel With {.ColumnCount = 2, .AutoSize = True, .Dock = DockStyle.Fill, .Padding = New Padding(8)}
         For i As Integer = 0 To 2
             Beschriftung(i) = New Label With {.AutoSize = True}
         Next
-        p.Controls.AddRange(New Control() {Beschriftung(0), txtIP, Beschriftung(1), txtPort, chkAutoConnect, chkReAutoConnect, Beschriftung(2), txtInfo, cmdConnect, cmdDisconnect})
+        p.Controls.AddRange(New Control() {Beschriftung(0), txtIP, Beschriftung(1), txtPort, chkAutoConnect, chkReAutoConnect, Beschriftung(2), txtInfo, cmdConnect, cmdDisconnect, cmdSave, cmdOK})
         Controls.Add(p)
-        Size = New Size(380, 220)
+        AutoSize = True
+        AutoSizeMode = AutoSizeMode.GrowAndShrink
     End Sub
 
     Private Sub frmWifiTCPClient_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
@@ -33,19 +38,42 @@ Public Class frmWifiTCPClient
         chkReAutoConnect.Text = strfrmWifiTCPClient(16)
         cmdConnect.Text = strfrmWifiTCPClient(45)
         cmdDisconnect.Text = strfrmWifiTCPClient(40)
+        cmdSave.Text = strfrmWifiTCPClient(25)
+        cmdOK.Text = strfrmWifiTCPClient(50)
         txtIP.Text = WifiClientIP
         txtPort.Text = WifiClientPort.ToString
         chkAutoConnect.Checked = WifiClientAutoConnect
         chkReAutoConnect.Checked = WifiClientReAutoConnect
-        If WifiTCPClientConnected Then txtInfo.Text = strfrmWifiTCPClient(35)
+        tmrStatus_Tick(Nothing, Nothing)
+        tmrStatus.Start()
     End Sub
 
-    Private Sub Einstellung_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles txtIP.Validated, txtPort.Validated, chkAutoConnect.CheckedChanged, chkReAutoConnect.CheckedChanged
-        WifiClientIP = txtIP.Text
-        WifiClientPort = CInt(Val(txtPort.Text))
+    ''' <summary>The TCP status: the connection of myClient.</summary>
+    Private Sub tmrStatus_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrStatus.Tick
+        txtInfo.Text = If(WifiTCPClientConnected, strfrmWifiTCPClient(35), "")
+    End Sub
+
+    Private Sub Schalter_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles chkAutoConnect.CheckedChanged, chkReAutoConnect.CheckedChanged
         WifiClientAutoConnect = chkAutoConnect.Checked
         WifiClientReAutoConnect = chkReAutoConnect.Checked
     End Sub
+
+    ''' <summary>Stores address and port; a field that is not valid gets its message and the stored value back.</summary>
+    Private Function Speichern() As Boolean
+        If Not frmWiFiSettings.IsValidAddress(txtIP.Text) Then
+            MsgBox(strfrmWifi(510), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtIP.Text = WifiClientIP
+            Return False
+        End If
+        If Not frmWiFiSettings.IsValidPort(txtPort.Text) Then
+            MsgBox(strfrmWifi(540), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
+            txtPort.Text = WifiClientPort.ToString
+            Return False
+        End If
+        WifiClientIP = txtIP.Text
+        WifiClientPort = CInt(txtPort.Text)
+        Return True
+    End Function
 
     ''' <summary>Connects myClient to WifiClientIP:WifiClientPort; its events report the result.</summary>
     Public Sub MyWifiClientConnect()
@@ -55,12 +83,26 @@ Public Class frmWifiTCPClient
     End Sub
 
     Private Sub cmdConnect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdConnect.Click
-        MyWifiClientConnect()
+        If Speichern() Then MyWifiClientConnect()
     End Sub
 
     Private Sub cmdDisconnect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDisconnect.Click
         myClient.CloseConnection()
+        ' A disconnection asked for is not followed by "Auto Connect nach Trennung".
+        Dim Ende As Date = Now.AddSeconds(2)
+        Do While WifiTCPClientConnected And Now < Ende
+            Threading.Thread.Sleep(10)
+        Loop
+        CloseWifiCheckingThread()
         txtInfo.Text = ""
+    End Sub
+
+    Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSave.Click
+        Speichern()
+    End Sub
+
+    Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
+        If Speichern() Then Close()
     End Sub
 
 End Class
