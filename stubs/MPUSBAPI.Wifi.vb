@@ -111,6 +111,7 @@ Partial Public Module MPUSBAPI
             Loop
         Catch ex As SocketException                          ' the server was stopped
         Catch ex As ObjectDisposedException
+        Catch ex As InvalidOperationException
         End Try
     End Sub
 

@@ -53,8 +53,11 @@ Public Class frmWifiTCPClient
         txtInfo.Text = If(WifiTCPClientConnected, strfrmWifiTCPClient(35), "")
     End Sub
 
-    Private Sub Schalter_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles chkAutoConnect.CheckedChanged, chkReAutoConnect.CheckedChanged
+    Private Sub chkAutoConnect_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkAutoConnect.CheckedChanged
         WifiClientAutoConnect = chkAutoConnect.Checked
+    End Sub
+
+    Private Sub chkReAutoConnect_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkReAutoConnect.CheckedChanged
         WifiClientReAutoConnect = chkReAutoConnect.Checked
     End Sub
 
