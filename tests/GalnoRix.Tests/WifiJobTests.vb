@@ -102,14 +102,22 @@ Public Class WifiEinstellungenTests
     End Sub
 
     ''' <summary>
-    ''' Writes the device file. The stand-in reads it again when its time changes, and the program
-    ''' polls all the time: a read between emptying and writing the file can see it empty with the
-    ''' time that the finished file keeps. So the time is set anew once the file is written.
+    ''' Writes the device file, which the program polls all the time. Mono keeps Windows' sharing
+    ''' rules inside a process, so a write while the stand-in reads fails and is tried again. The
+    ''' stand-in reads the file again when its time changes, and a read between emptying and
+    ''' writing it sees it empty with the time that the finished file keeps: the time is set anew.
     ''' </summary>
     Friend Shared Sub Geraetedatei(ByVal Pfad As String, ByVal Zeilen() As String)
         Dim Vorher As Date = IO.File.GetLastWriteTimeUtc(Pfad)
-        IO.File.WriteAllLines(Pfad, Zeilen)
-        IO.File.SetLastWriteTimeUtc(Pfad, New Date(Math.Max(Date.UtcNow.Ticks, Vorher.AddSeconds(1).Ticks), DateTimeKind.Utc))
+        For Versuch As Integer = 1 To 100
+            Try
+                IO.File.WriteAllLines(Pfad, Zeilen)
+                IO.File.SetLastWriteTimeUtc(Pfad, New Date(Math.Max(Date.UtcNow.Ticks, Vorher.AddSeconds(1).Ticks), DateTimeKind.Utc))
+                Exit For
+            Catch ex As IO.IOException
+                Threading.Thread.Sleep(10)
+            End Try
+        Next
     End Sub
 
     <Fact>
