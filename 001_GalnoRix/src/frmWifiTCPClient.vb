@@ -48,6 +48,10 @@ Public Class frmWifiTCPClient
         tmrStatus.Start()
     End Sub
 
+    Private Sub frmWifiTCPClient_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        tmrStatus.Dispose()
+    End Sub
+
     ''' <summary>The TCP status: the connection of myClient.</summary>
     Private Sub tmrStatus_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrStatus.Tick
         txtInfo.Text = If(WifiTCPClientConnected, strfrmWifiTCPClient(35), "")
