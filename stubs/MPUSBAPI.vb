@@ -19,9 +19,9 @@ Imports System.IO
 '''                                  MITUTOYO, its raw data, and "z1"/"z2" while its Z inputs are on
 ''' A channel without a line is not connected. A 1 on a channel's zero line (bytes 1..4, 12, 13 of the
 ''' poll) zeroes it, as the device does: it reads 0 and from then on the file's reading less the one
-''' it had at the zero.
+''' it had at the zero. The WiFi module's lines (ap, modul, tcp) are read by MPUSBAPI.Wifi.vb.
 ''' </summary>
-Public Module MPUSBAPI
+Partial Public Module MPUSBAPI
 
     Public Const MP_WRITE As Integer = 0
     Public Const MP_READ As Integer = 1
@@ -102,6 +102,7 @@ Public Module MPUSBAPI
                 Catch ex As Exception                    ' a line that does not parse is left out
                 End Try
             Next
+            WifiLesen(Zeilen)                        ' the WiFi module's lines (MPUSBAPI.Wifi.vb)
             Geladen = Zeit
             UsbAus = False
         End If
@@ -233,6 +234,7 @@ Public Module MPUSBAPI
                 r.Add(CByte(If(WifiAn, &HAA, 0)))
             Case &H82, &H83
                 WifiAn = d(0) = &H82
+                WifiSchalten()
                 r.Add(d(0))
             Case &H51
                 r.Add(Skip)
@@ -270,17 +272,8 @@ Public Module MPUSBAPI
                         r.AddRange(New ArraySegment(Of Byte)(g(K), 4, 4))
                     Next
                 End If
-            ' No WiFi module sits behind this device: the requests that tunnel AT text to it get
-            ' replies of their lengths with nothing in them (no text received, flash empty).
-            Case &H78, &H7E
-                r.AddRange(New Byte(61) {})
-            Case &H79, &H7C
-                r.Add(0)
-            Case &H7A, &H7B, &H7D
-                r.AddRange(New Byte(1) {})
-            Case &H7F
-            Case &H84
-                r.AddRange(New Byte(3) {})
+            Case &H78 To &H7F, &H84                     ' the WiFi module and the flash (MPUSBAPI.Wifi.vb)
+                WifiModul(d, r)
             Case Else
                 Return Nothing
         End Select

@@ -255,6 +255,8 @@ Partial Friend Class MDIMain
             ' Mono keeps the quotes around a path with spaces in Command(); the path is taken without them
             OpenFile(Replace(Command(), Chr(34), ""))
         End If
+        ' TCP/IP Client: "Auto Connect bei Programmstart", with the address of the settings file just read
+        If WifiClientAutoConnect Then frmWifiTCPClient.MyWifiClientConnect()
 
         SkipChannelSet = True
 

@@ -165,6 +165,9 @@ Partial Class MDIMain
         ChannelAssignmentCCY = 1 : ChannelAssignmentMPFY = 1 : ChannelAssignmentCCFY = 1
         ChannelAssignmentMSAY = 1 : ChannelAssignmentMSAZ = 2
         ChannelAssignmentMSLY = 1 : ChannelAssignmentMSLZ = 2
+        ' TCP/IP Client: the client's own address and port until a settings file gives others
+        WifiClientIP = myClient.IP
+        WifiClientPort = myClient.Port
     End Sub
 
 End Class
