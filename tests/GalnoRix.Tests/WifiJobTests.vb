@@ -162,14 +162,14 @@ Public Class UsbAusWifiTests
         Assert.True(P.Programm.WifiEinschalten(), "WiFi not on")
         Assert.True(P.Programm.TcpClientVerbinden(Port), "TCP client not connected")
         P.Programm.KanalAnzeigeOeffnen()
-        Assert.Equal("X0.4858 inch", P.Programm.Anzeige("X0.4858 inch"))
+        Assert.Equal("X12.34 mm", P.Programm.Anzeige("X12.34 mm"))
 
         Assert.True(P.Programm.UsbAusschalten(), "no question")
         Assert.True(P.Programm.AufWifi(), "device not handed over to WiFi")
         ' The next reading can only come over TCP: with WifiConnected every exchange goes there.
         Geraet(2) = "1 A -7.5 mm"
         WifiEinstellungenTests.Geraetedatei(P.Geraet, Geraet)
-        Assert.Equal("-0.2953 inch", P.Programm.Anzeige("-0.2953 inch"))
+        Assert.Equal("-7.50 mm", P.Programm.Anzeige("-7.50 mm"))
         Assert.True(P.Programm.WifiVerbunden())
 
         ' Without the tcp line the module stops serving, so no listener outlives the program.
