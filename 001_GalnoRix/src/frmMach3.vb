@@ -169,10 +169,11 @@ Public Class frmMach3
         Close()
     End Sub
 
-    ''' <summary>The per-slave settings and their Temp twins, in the same order.</summary>
-    Private Function Einstellungen() As Array()()
-        Return {New Array() {ChannelAssignmentX, ChannelAssignmentY, ChannelAssignmentZ, ChannelAssignment4, SensorAssignment, Mach3MaxDeviation, Mach3WarningEnabled, Mach3WarningTime, Mach3SlaveDescription},
-                New Array() {ChannelAssignmentXTemp, ChannelAssignmentYTemp, ChannelAssignmentZTemp, ChannelAssignment4Temp, SensorAssignmentTemp, Mach3MaxDeviationTemp, Mach3WarningEnabledTemp, Mach3WarningTimeTemp, Mach3SlaveDescriptionTemp}}
+    ''' <summary>Each per-slave setting followed by its Temp twin.</summary>
+    Private Function Einstellungen() As Array()
+        Return {ChannelAssignmentX, ChannelAssignmentXTemp, ChannelAssignmentY, ChannelAssignmentYTemp, ChannelAssignmentZ, ChannelAssignmentZTemp,
+                ChannelAssignment4, ChannelAssignment4Temp, SensorAssignment, SensorAssignmentTemp, Mach3MaxDeviation, Mach3MaxDeviationTemp,
+                Mach3WarningEnabled, Mach3WarningEnabledTemp, Mach3WarningTime, Mach3WarningTimeTemp, Mach3SlaveDescription, Mach3SlaveDescriptionTemp}
     End Function
 
     ''' <summary>Keeps the current settings in the Temp twins, which Abbrechen goes back to.</summary>
@@ -180,20 +181,14 @@ Public Class frmMach3
         TCPModbusEnabledTemp = TCPModbusEnabled
         Mach3PCTemp = Mach3PC
         Mach3ActiveSlaveTemp = Mach3ActiveSlave
-        Dim e As Array()() = Einstellungen()
-        For i As Integer = 0 To e(0).Length - 1
-            Array.Copy(e(0)(i), e(1)(i), e(0)(i).Length)
-        Next
+        Uebernehmen(True, Einstellungen())
     End Sub
 
     Private Sub UndoChanges()
         TCPModbusEnabled = TCPModbusEnabledTemp
         Mach3PC = Mach3PCTemp
         Mach3ActiveSlave = Mach3ActiveSlaveTemp
-        Dim e As Array()() = Einstellungen()
-        For i As Integer = 0 To e(0).Length - 1
-            Array.Copy(e(1)(i), e(0)(i), e(0)(i).Length)
-        Next
+        Uebernehmen(False, Einstellungen())
     End Sub
 
     Private Sub tmrAnzeige_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrAnzeige.Tick
