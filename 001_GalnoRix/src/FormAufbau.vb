@@ -267,6 +267,18 @@ Module FormAufbau
         End If
     End Sub
 
+    ''' <summary>
+    ''' An axis' channel list: the channels of a table (texts 15..20), the assigned channel (index 0 =
+    ''' channel 1) selected, and a choice handed to Setzen.
+    ''' </summary>
+    Public Sub Kanalzuordnung(ByVal Texte() As String, ByVal Liste As ComboBox, ByVal Zuordnung As Integer, ByVal Setzen As Action(Of Integer))
+        For k As Integer = 15 To 20
+            Liste.Items.Add(Texte(k))
+        Next
+        If Zuordnung >= 0 And Zuordnung <= 5 Then Liste.SelectedIndex = Zuordnung
+        AddHandler Liste.SelectedIndexChanged, Sub() Setzen(Liste.SelectedIndex)
+    End Sub
+
     ''' <summary>One switch a channel (the texts von..von + 5 of a table) for the slots 1..6 of Werte, in one row.</summary>
     Public Sub Kanalschalter(ByVal frm As Form, ByVal Beschriftung As String, ByVal Texte() As String, ByVal von As Integer, ByVal Werte() As Boolean)
         Dim p As New FlowLayoutPanel With {.AutoSize = True}

@@ -37,17 +37,9 @@ Friend Class frmPointCollection
         cmdAktuell.Text = strfrmPointCollection(14)
         cmdSpeichern.Text = strfrmPointCollection(40)
         lblZuordnung.Text = strfrmPointCollection(24)
-        Dim Listen() As ComboBox = {cmbX, cmbY, cmbZ}
-        Dim Zuordnung() As Integer = {ChannelAssignmentPointX, ChannelAssignmentPointY, ChannelAssignmentPointZ}
-        For a As Integer = 0 To 2
-            For k As Integer = 15 To 20
-                Listen(a).Items.Add(strfrmPointCollection(k))
-            Next
-            If Zuordnung(a) >= 0 And Zuordnung(a) <= 5 Then Listen(a).SelectedIndex = Zuordnung(a)
-        Next
-        AddHandler cmbX.SelectedIndexChanged, Sub() ChannelAssignmentPointX = cmbX.SelectedIndex
-        AddHandler cmbY.SelectedIndexChanged, Sub() ChannelAssignmentPointY = cmbY.SelectedIndex
-        AddHandler cmbZ.SelectedIndexChanged, Sub() ChannelAssignmentPointZ = cmbZ.SelectedIndex
+        Kanalzuordnung(strfrmPointCollection, cmbX, ChannelAssignmentPointX, Sub(i) ChannelAssignmentPointX = i)
+        Kanalzuordnung(strfrmPointCollection, cmbY, ChannelAssignmentPointY, Sub(i) ChannelAssignmentPointY = i)
+        Kanalzuordnung(strfrmPointCollection, cmbZ, ChannelAssignmentPointZ, Sub(i) ChannelAssignmentPointZ = i)
         Dim Spalten() As Integer = {3, 4, 6, 8, 2}
         For c As Integer = 0 To 4
             dgvPoints.Columns(c).HeaderText = strfrmPointCollection(Spalten(c))

@@ -51,17 +51,9 @@ Public Class frmToolOffset
         chkInvertieren.Text = strfrmToolOffset(10)
         chkInvertieren.Checked = ToolMode
         lblZuordnung.Text = strfrmToolOffset(24)
-        Dim Listen() As ComboBox = {cmbX, cmbY, cmbZ}
-        Dim Zuordnung() As Integer = {ChannelAssignmentToolX, ChannelAssignmentToolY, ChannelAssignmentToolZ}
-        For a As Integer = 0 To 2
-            For k As Integer = 15 To 20
-                Listen(a).Items.Add(strfrmToolOffset(k))
-            Next
-            If Zuordnung(a) >= 0 And Zuordnung(a) <= 5 Then Listen(a).SelectedIndex = Zuordnung(a)
-        Next
-        AddHandler cmbX.SelectedIndexChanged, Sub() ChannelAssignmentToolX = cmbX.SelectedIndex
-        AddHandler cmbY.SelectedIndexChanged, Sub() ChannelAssignmentToolY = cmbY.SelectedIndex
-        AddHandler cmbZ.SelectedIndexChanged, Sub() ChannelAssignmentToolZ = cmbZ.SelectedIndex
+        Kanalzuordnung(strfrmToolOffset, cmbX, ChannelAssignmentToolX, Sub(i) ChannelAssignmentToolX = i)
+        Kanalzuordnung(strfrmToolOffset, cmbY, ChannelAssignmentToolY, Sub(i) ChannelAssignmentToolY = i)
+        Kanalzuordnung(strfrmToolOffset, cmbZ, ChannelAssignmentToolZ, Sub(i) ChannelAssignmentToolZ = i)
         IsfrmToolOffsetLoaded = True
     End Sub
 
