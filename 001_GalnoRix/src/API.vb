@@ -48,12 +48,12 @@ Module API
     ' API-Funktionen
 
     Public Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-    Public Declare Function FindWindowEx Lib "user32" Alias "FindWindowExA" (ByVal hWndParent As Long, ByVal hWndChildAfter As Long, ByVal lpszClass As String, ByVal lpszCaption As String) As Long
+    Public Declare Function FindWindowEx Lib "user32" Alias "FindWindowExA" (ByVal hWndParent As Integer, ByVal hWndChildAfter As Integer, ByVal lpszClass As String, ByVal lpszCaption As String) As Integer
     Public Declare Function GetParent Lib "user32" (ByVal hwnd As Integer) As Integer
     Public Declare Function GetWindow Lib "user32" (ByVal hwnd As Integer, ByVal wCmd As Integer) As Integer
     Public Declare Function GetWindowLong Lib "user32.dll" Alias "GetWindowLongA" (ByVal hwnd As Integer, ByVal nIndex As Integer) As Integer
 
-    Public Declare Function GetTopWindow Lib "user32.dll" (ByVal hwnd As Long) As Long
+    Public Declare Function GetTopWindow Lib "user32.dll" (ByVal hwnd As Integer) As Integer
     Public Declare Function GetWindowTextA Lib "user32" (ByVal hwnd As Integer, ByVal lpString As String, ByVal cch As Integer) As Integer
     Public Declare Function GetAsyncKeyState Lib "user32.dll" Alias "GetAsyncKeyState" (ByVal nVirtKey As Integer) As Short
     Public Declare Function IsIconic Lib "user32" (ByVal hwnd As Integer) As Integer
@@ -91,7 +91,7 @@ Module API
     Public Declare Function GetForegroundWindow Lib "user32" () As Integer
     Public Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As IntPtr) As Boolean
     Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Long) As Integer
-    Public Declare Sub keybd_event Lib "user32" (ByVal bVk As Byte, ByVal bScan As Byte, ByVal dwFlags As Long, ByVal dwExtraInfo As Long)
+    Public Declare Sub keybd_event Lib "user32" (ByVal bVk As Byte, ByVal bScan As Byte, ByVal dwFlags As Integer, ByVal dwExtraInfo As Integer)
 
 
     ''' <summary>
@@ -246,15 +246,19 @@ Module API
         dtSub = dt.CreateSubKey("DefaultIcon")
         ' ",1" selects the icon with index 1 in the executable's resources.
         dtSub.SetValue(Nothing, sAPPPfad & ",1")
+        dtSub.Close()
 
         dtSub = dt.CreateSubKey("shell\open\command")
         ' %1 is replaced with the opened file's path and passed to the program as its argument.
-        dtSub.SetValue(Nothing, sAPPPfad & " %1")
+        dtSub.SetValue(Nothing, sAPPPfad & " ""%1""")
+        dtSub.Close()
+        dt.Close()
 
 
         ' The extension is mapped last, after the ProgID it points to exists.
         dt = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(".c2p")
         dt.SetValue(Nothing, "GalnoRix File")
+        dt.Close()
 
     End Sub
 
@@ -274,11 +278,12 @@ Module API
         <FieldOffset(6)> Public wParamH As Short
     End Structure
 
+    <StructLayout(LayoutKind.Explicit)> _
     Public Structure INPUT
-        Dim dwType As Integer
-        Dim mouseInput As MOUSEINPUT
-        Dim keyboardInput As KEYBDINPUT
-        Dim hardwareInput As HARDWAREINPUT
+        <FieldOffset(0)> Dim dwType As Integer
+        <FieldOffset(4)> Dim mouseInput As MOUSEINPUT
+        <FieldOffset(4)> Dim keyboardInput As KEYBDINPUT
+        <FieldOffset(4)> Dim hardwareInput As HARDWAREINPUT
     End Structure
 
     <StructLayout(LayoutKind.Explicit)> _
