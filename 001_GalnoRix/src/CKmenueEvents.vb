@@ -27,13 +27,13 @@ Public Class CKmenueEvents
             ' case never matches.
             Case ExcelStrings.cBarKontextName0 & Str(ExcelSystem.Aktiverkanal) : Call InfoAusgeben(ExcelSystem.Aktiverkanal)
             Case ExcelStrings.cBarKontextName1 : Call Anfangszellesetzen()
-            ' The column is stored here before the call, and Messelementspaltesetzen copies it
+            ' Messelementspaltesetzen stores the column once its checks pass, and copies it
             ' into the Old column afterwards. The element number passed is 1 to 4, not one of the
             ' 1, 2, 4, 8 codes of CollisionCheck.
-            Case ExcelStrings.cBarKontextName2 : ExcelSystem.Messkanalspalte(KanalNr) = ExcelSystem.myExcelApp.ActiveCell.Column : Call Messelementspaltesetzen(1)
-            Case ExcelStrings.cBarKontextName3 : ExcelSystem.Messwertspalte(KanalNr) = ExcelSystem.myExcelApp.ActiveCell.Column : Call Messelementspaltesetzen(2) : Variable.lblSpaltenZoUpdateRequest = LEDein
-            Case ExcelStrings.cBarKontextName4 : ExcelSystem.Messzeitspalte(KanalNr) = ExcelSystem.myExcelApp.ActiveCell.Column : Call Messelementspaltesetzen(3) : Variable.lblSpaltenZoUpdateRequest = LEDein
-            Case ExcelStrings.cBarKontextName5 : ExcelSystem.Messdatumspalte(KanalNr) = ExcelSystem.myExcelApp.ActiveCell.Column : Call Messelementspaltesetzen(4) : Variable.lblSpaltenZoUpdateRequest = LEDein
+            Case ExcelStrings.cBarKontextName2 : Call Messelementspaltesetzen(1)
+            Case ExcelStrings.cBarKontextName3 : Call Messelementspaltesetzen(2) : Variable.lblSpaltenZoUpdateRequest = LEDein
+            Case ExcelStrings.cBarKontextName4 : Call Messelementspaltesetzen(3) : Variable.lblSpaltenZoUpdateRequest = LEDein
+            Case ExcelStrings.cBarKontextName5 : Call Messelementspaltesetzen(4) : Variable.lblSpaltenZoUpdateRequest = LEDein
             Case ExcelStrings.cBarKontextName6 : Call Anfangszelleloeschen()
             Case ExcelStrings.cBarKontextName7 : ExcelSystem.frmExcelShow = LEDein
         End Select
@@ -589,6 +589,13 @@ Public Class CKmenueEvents
                 MsgBox(MeldungString, MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground)
                 Exit Sub
             End If
+
+            Select Case Element
+                Case EinsProzessor : ExcelSystem.Messkanalspalte(Kanal) = ExcelSystem.myExcelApp.ActiveCell.Column
+                Case ZweiProzessoren : ExcelSystem.Messwertspalte(Kanal) = ExcelSystem.myExcelApp.ActiveCell.Column
+                Case DreiProzessoren : ExcelSystem.Messzeitspalte(Kanal) = ExcelSystem.myExcelApp.ActiveCell.Column
+                Case VierProzessoren : ExcelSystem.Messdatumspalte(Kanal) = ExcelSystem.myExcelApp.ActiveCell.Column
+            End Select
 
             '-----------------------------------------------------------------------------------'
             ' wenn noch ein anderer Messkanal an selber Stelle
