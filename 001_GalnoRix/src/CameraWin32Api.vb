@@ -340,10 +340,12 @@ Public Class CameraWin32Api
     ByVal hwnd As IntPtr, _
     ByVal wMsg As Int32, _
     ByVal wParam As Int32, _
-    ByVal lParam As BITMAPINFO, _
+    ByRef lParam As BITMAPINFO, _
     ByVal fuFlags As Int32, _
     ByVal uTimeout As Int32, _
     ByVal lpdwResult As Int32) As Int32
+
+    Private Declare Function DestroyWindow Lib "user32" (ByVal hwnd As IntPtr) As Boolean
 
     'User Defined variables
     Private _hwnd As IntPtr
@@ -406,9 +408,11 @@ Public Class CameraWin32Api
         ' exceed 3, meaning at least four must succeed. On failure MyHandle keeps its earlier
         ' value.
         If Not mDriverHandle.Equals(IntPtr.Zero) And addOn > 3 Then
+            If Not MyHandle.Equals(IntPtr.Zero) Then DestroyWindow(MyHandle)
             MyHandle = mDriverHandle
             Return mDriverHandle
         Else
+            If Not mDriverHandle.Equals(IntPtr.Zero) Then DestroyWindow(mDriverHandle)
             Return IntPtr.Zero
         End If
 
