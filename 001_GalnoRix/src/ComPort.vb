@@ -48,7 +48,9 @@ Module ComPort
 		OpenCOMPort = 1
 		' A rejected name returns -1 before the current port is closed.
 		Try
-			MyComPort.PortName = PortName
+			Using NameCheck As New SerialPort
+				NameCheck.PortName = PortName
+			End Using
 		Catch ex As Exception
 			OpenCOMPort = -1
 			strComPortCommunication = ex.Message
@@ -71,6 +73,7 @@ Module ComPort
 				.ReadTimeout = TimeOut
 				.WriteTimeout = TimeOut
 				' Attached before Open so the first incoming bytes already raise the handler.
+				RemoveHandler .DataReceived, AddressOf MDIMain.ReceiveHandlerCaller
 				AddHandler .DataReceived, AddressOf MDIMain.ReceiveHandlerCaller
 				.Open()
 			End With
@@ -139,7 +142,7 @@ Module ComPort
 
 		Dim i, j As Integer
 
-		For i = 0 To aByteArrayLength - searchArrayLength - 2
+		For i = 0 To aByteArrayLength - searchArrayLength
 			For j = 0 To searchArrayLength - 1
 
 				If aByteArray(i + j) = searchByteArray(j) Then
@@ -179,7 +182,7 @@ Module ComPort
 
 		' Scans forward and overwrites the result on every match, so the last match wins. Exit For
 		' leaves only the inner loop.
-		For i = 0 To aByteArrayLength - searchArrayLength - 1
+		For i = 0 To aByteArrayLength - searchArrayLength
 			For j = 0 To searchArrayLength - 1
 
 				If aByteArray(i + j) = searchByteArray(j) Then
@@ -330,8 +333,8 @@ Module ComPort
 			Dim iLastIndexPlusString As Integer = LastIndexOf(rcvQArray, GetComPortByteArray(strPlusString, frmComPortStartByteType))
 			Dim iLastIndexMinusString As Integer = LastIndexOf(rcvQArray, GetComPortByteArray(strMinusString, frmComPortStartByteType))
 			Dim LastStartStringLenght As Integer = frmComPortStartByteString.Length
-			If iLastIndexPlusString > 0 Then LastStartStringLenght = strPlusString.Length
-			If iLastIndexMinusString > 0 Then LastStartStringLenght = strMinusString.Length
+			If iLastIndexPlusString > -1 And iLastIndexPlusString = iLastIndexStartBytes Then LastStartStringLenght = strPlusString.Length
+			If iLastIndexMinusString > -1 And iLastIndexMinusString = iLastIndexStartBytes Then LastStartStringLenght = strMinusString.Length
 			' A sign marker counts only if it begins where the last start marker begins. Otherwise
 			' it belongs to an older package.
 			If iLastIndexPlusString <> iLastIndexStartBytes Then iLastIndexPlusString = -1
@@ -349,16 +352,14 @@ Module ComPort
 				End If
 			End If
 
-			' This branch is skipped both when no start marker was found and when it sits at
-			' position 0.
-			If iLastIndexStartBytes > 0 Then
+			' This branch is skipped when no start marker was found.
+			If iLastIndexStartBytes > -1 Then
 				' Decode only once the whole package is inside the window.
 				If (iLastIndexStartBytes + LastStartStringLenght + frmComPortPackageSize - 1) <= rcvQArray.Length Then
-					' Stays a single zero byte when the package size is 0 or the payload would
-					' start at index 0 or 1.
+					' Stays a single zero byte when the package size is 0.
 					Dim ThisPackage As Byte() = New Byte(0) {}
 					If frmComPortPackageSize > 0 Then
-						If iMinIndex > 1 Then
+						If iMinIndex > 0 Then
 							ReDim ThisPackage(frmComPortPackageSize - 1)
 							For i As Integer = iMinIndex To iMinIndex + frmComPortPackageSize - 1
 								' Positions past the end of the window stay zero in the package.
