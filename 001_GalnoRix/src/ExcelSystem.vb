@@ -155,6 +155,7 @@ Module ExcelSystem
 
         End If
 
+        xlObj.Quit()
         xlObj = Nothing
 
     End Function
@@ -170,7 +171,7 @@ Module ExcelSystem
 
         Dim Index As Int16 = -1, Cnt As Int16
 
-        Index = 0
+        Index = -1
 
         With List
             ' The conversion to Int16 throws an OverflowException for more than 32767 items.
@@ -178,6 +179,7 @@ Module ExcelSystem
 
             ' Nothing for an Int16 equals 0, so an empty list leaves the function here.
             If Cnt = Nothing Then
+                IsStringInList = Index
                 Exit Function
             End If
 
