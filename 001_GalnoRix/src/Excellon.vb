@@ -115,7 +115,7 @@ Module Excellon
             If TempLineContent = "M72" Then
                 Function1 = 2
             End If
-            ' M30 ends only this counting pass.
+            ' M30 ends the program; every pass stops there.
             If TempLineContent = "M30" Then Exit For
 
             TempLineContent = FormatLines(TempLineContent)
@@ -175,6 +175,7 @@ Module Excellon
                 'Deals with all the header stuff
 
                 For Each TempLineContent In Source
+                    If TempLineContent = "M30" Then Exit For
 
                     TempLineContent = FormatLines(TempLineContent)
 
@@ -206,6 +207,7 @@ Module Excellon
                 '*****************************************************************************************
 
                 For Each TempLineContent In Source
+                    If TempLineContent = "M30" Then Exit For
                     If InStr(TempLineContent, "T") = 1 Then
                         If IsNumeric(Mid(TempLineContent, 2, 1)) Or IsNumeric(Mid(TempLineContent, 2, 2)) Then
                             ' The body runs once with i = 2, so at most two characters after T are
@@ -224,7 +226,7 @@ Module Excellon
                         If IsNumeric(Mid(TempLineContent, 2, 1)) Or IsNumeric(Mid(TempLineContent, 2, 2)) Then
                             Dim PunktMinusX As Integer = InStr(TempLineContent, "Y")
                             If PunktMinusX > 0 Then
-                                If IsNumeric(Mid(TempLineContent, PunktMinusX + 1, CheckNumeric(TempLineContent, PunktMinusX + 1))) Then
+                                If IsNumeric(Mid(TempLineContent, PunktMinusX + 1, CheckNumeric(TempLineContent, PunktMinusX + 1))) AndAlso TempLineContent.Length = PunktMinusX + CheckNumeric(TempLineContent, PunktMinusX + 1) Then
                                     HoleCoordIndex += 1
 
                                     'Hole Diameter

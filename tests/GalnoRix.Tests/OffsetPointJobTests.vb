@@ -71,6 +71,10 @@ Public Class OffsetPointJobTests
                        Assert.Equal({3D, 0.8D, 1.2D, 10D, 20D, 15D, -2.5D}, Lesen({"M48", "M71", "T1C0.8", "T2C1.2", "%", "T1", "X100000Y50000", "X200000Y50000", "T2", "X150000Y-25000", "M30"}))
                        Assert.Equal({3D, 0.889D, 3.175D, 25.4D, 50.8D, -38.1D, 6.35D}, Lesen({"M48", "M72", "T1C0.035", "T2C0.125", "%", "T1", "X10000Y5000", "X20000Y5000", "T2", "X-15000Y2500", "M30"}))
                        Assert.Equal({"T1", "T2"}, {Variable.Holes(2).Tool, Variable.Holes(3).Tool})
+                       ' A line with text after the Y value, and a hole after the end M30: neither is read.
+                       Dim Gelesen As Decimal() = Nothing
+                       Assert.Equal("", Meldung(Sub() Gelesen = Lesen({"M48", "M71", "T1C0.8", "T2C1.2", "%", "T1", "X100000Y50000", "X200000Y50000", "X250000Y50000 ;", "T2", "X150000Y-25000", "M30", "X300000Y0"})))
+                       Assert.Equal({3D, 0.8D, 1.2D, 10D, 20D, 15D, -2.5D}, Gelesen)
                        File.WriteAllText(Datei, "")
                        Excellon.ExcellonReader(Excellon.TextFileReader(Datei))
                        Assert.Equal(0, Variable.NumberOfHoles)
