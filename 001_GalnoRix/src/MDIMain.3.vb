@@ -106,13 +106,12 @@ Partial Class MDIMain
             SaveSetting(My.Application.Info.Title, "Settings", "WindowWidth", Me.Width.ToString)
         Catch eee As Exception
             MsgBox(strMDIMain(153), MsgBoxStyle.Information)
-            Me.Close()
         End Try
 
         Try
             WifiSamplePauseSetRegistry(WifiSamplePause)
         Catch ee As Exception
-            Me.Close()
+
         End Try
 
     End Sub
@@ -126,6 +125,7 @@ Partial Class MDIMain
             ' the Catch below asks for confirmation instead.
             sub_key = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
             strQuestion = sub_key.GetValue("ShowMessage")
+            sub_key.Close()
             ' Only the exact string "0" skips the confirmation. Any other value, or no value,
             ' leads to the dialog.
             If strQuestion = "0" Then GoTo l1
