@@ -697,7 +697,7 @@ Partial Class MDIMain
                 Me.Text = "GalnoRix Interface"
             End If
 
-            ' Any exception during the wait or the write ends the save without a message, and the
+            ' Any exception during the wait or the write ends the save with a message, and the
             ' window title has already been changed to the new name.
             Try
                 Dim StartTime As Long = Now.Ticks
@@ -715,6 +715,7 @@ Partial Class MDIMain
 
                 XMLWriter(strConfSavePath)
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
             End Try
         End If
     End Sub
@@ -762,11 +763,12 @@ Partial Class MDIMain
             If frmWiFiSettings.IsHandleCreated Then frmWiFiSettings.Close()
             If IsfrmAboutLoaded Then About.Close()
 
-            ' A failed load is discarded without a message; strConfSavePath already points to the
+            ' A failed load is reported with a message; strConfSavePath already points to the
             ' chosen file.
             Try
                 OpenFile(strConfSavePath)
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
             End Try
         End If
     End Sub
