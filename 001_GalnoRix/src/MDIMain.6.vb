@@ -336,7 +336,7 @@ Partial Class MDIMain
                 frmPointCollection.Show()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxSetForeground)
         End Try
 
     End Sub
@@ -506,18 +506,18 @@ Partial Class MDIMain
 
     Public Sub ShowWifiSetRegistry(Optional ByVal Enabled As Boolean = False)
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey
-            RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix", True)
-            Select Case Enabled
-                Case False
-                    RegistryKey.SetValue("ShowWifi", "0")
-                Case True
-                    ' A second, read-only handle is used only to compare the stored text, so the
-                    ' value is rewritten only when it differs.
-                    Dim Reg As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
-                    If (Reg.GetValue("ShowWifi") <> "770") Then RegistryKey.SetValue("ShowWifi", "770")
-            End Select
-            RegistryKey.Close()
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix", True)
+                Select Case Enabled
+                    Case False
+                        RegistryKey.SetValue("ShowWifi", "0")
+                    Case True
+                        ' A second, read-only handle is used only to compare the stored text, so
+                        ' the value is rewritten only when it differs.
+                        Using Reg As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
+                            If (Reg.GetValue("ShowWifi") <> "770") Then RegistryKey.SetValue("ShowWifi", "770")
+                        End Using
+                End Select
+            End Using
         Catch
         End Try
     End Sub
@@ -531,11 +531,9 @@ Partial Class MDIMain
         Dim value As Byte = 255
         Dim StrValue As String = ""
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey
-
-            RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
-
-            StrValue = CType(RegistryKey.GetValue("WifiSamplePause"), String)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
+                StrValue = CType(RegistryKey.GetValue("WifiSamplePause"), String)
+            End Using
             value = Byte.Parse(StrValue)
             ' A stored "150" is read back as 100, the same cap the setter applies.
             If value > 100 Then value = 100
@@ -554,9 +552,9 @@ Partial Class MDIMain
 
         Dim Rueckgabe As String = "", Value As String = ""
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey
-            RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
-            Value = CType(RegistryKey.GetValue("EmulatorEnabled"), String)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
+                Value = CType(RegistryKey.GetValue("EmulatorEnabled"), String)
+            End Using
             Rueckgabe = Value
 
         Catch
@@ -575,9 +573,9 @@ Partial Class MDIMain
 
         Dim Rueckgabe As String = "", Value As String = ""
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey
-            RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
-            Value = CType(RegistryKey.GetValue("RunningMinimized"), String)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
+                Value = CType(RegistryKey.GetValue("RunningMinimized"), String)
+            End Using
 
             If Value = "1" Then
                 Rueckgabe = "1"
