@@ -34,8 +34,8 @@ Partial Class MDIMain
             WifiMenuShown = False
             Exit Function
         End If
-        ' Both parts are compared separately: 3.71 shows the menus, 3.50 and 2.99 hide them.
-        If FirmwareVersionMSB > 2 And FirmwareVersionLSB > 70 Then
+        ' The version is compared as a whole number: 2.71 and above show the menus, 2.70 and below hide them.
+        If CInt(FirmwareVersionMSB) * 100 + CInt(FirmwareVersionLSB) > 270 Then
             Me.mnuWiFi.Visible = True
             Me.mnuWiFiSettings.Visible = True
             Me.mnuWifiDisableUSB.Visible = True
@@ -96,7 +96,7 @@ Partial Class MDIMain
         ' Without blnBullets there is no wait, so these lines use whatever WifiEnabled holds at
         ' this moment.
         mnuWiFi.Checked = WifiEnabled
-        mnuWiFi.Enabled = WifiEnabled And Not InitialisierenSysBusy
+        mnuWiFi.Enabled = Not InitialisierenSysBusy
         mnuWiFiSettings.Enabled = WifiEnabled And Not InitialisierenSysBusy
         mnuWifiDisableUSB.Enabled = WifiEnabled And Not InitialisierenSysBusy
     End Sub
@@ -337,8 +337,9 @@ Partial Class MDIMain
         Dim ShowWifitemp As String = ""
 
         Try
-            Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
-            ShowWifitemp = key.GetValue("ShowWifi")
+            Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\GalnoRix")
+                ShowWifitemp = key.GetValue("ShowWifi")
+            End Using
             Existing = System.Int32.Parse(ShowWifitemp)
         Catch
             Existing = 255
