@@ -179,9 +179,9 @@ Module Mach3
         Dim Enable As Boolean = True
         Dim KontiEinzel As Boolean = EINZEL
 
-        ' Both parts must pass, so firmware 3.5 stays in EINZEL mode because its LSB is below 19.
+        ' Firmware 2.19 or newer uses KONTI mode, so firmware 3.5 also uses KONTI mode.
         ' In KONTI mode a disabled channel gets no zero request at all.
-        If Variable.FirmwareVersionMSB >= 2 And Variable.FirmwareVersionLSB >= 19 Then KontiEinzel = KONTI
+        If Variable.FirmwareVersionMSB > 2 Or (Variable.FirmwareVersionMSB = 2 And Variable.FirmwareVersionLSB >= 19) Then KontiEinzel = KONTI
         Select Case Kanal
             Case 1
                 Select Case Variable.ProzessorEnable(1)
@@ -359,9 +359,9 @@ Module Mach3
             'Wenn der aktive Slave in FeedHold ist, rot aufleuchten lassen
             Select Case Variable.Mach3FeedHold(Variable.Mach3ActiveSlave)
                 Case False
-                    ' The background goes back to the form colour only while FeedHoldDone is still
-                    ' set for the active slave.
-                    If Variable.Mach3FeedHoldDone(Variable.Mach3ActiveSlave) = True Then .lblFeedHold.BackColor = .BackColor
+                    ' The background goes back to the form colour once the active slave is no
+                    ' longer in feed hold.
+                    If .lblFeedHold.BackColor <> .BackColor Then .lblFeedHold.BackColor = .BackColor
                 Case True
                     If .lblFeedHold.BackColor <> Color.Red Then .lblFeedHold.BackColor = Color.Red
             End Select
@@ -494,6 +494,8 @@ Module Mach3
                 ExePath = ExePath & "\" & ExeString & ".exe"
             End If
         Catch autEx As Exception
+        Finally
+            If reg IsNot Nothing Then reg.Close()
         End Try
         Return ExePath
 
