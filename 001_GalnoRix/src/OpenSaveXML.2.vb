@@ -17,8 +17,8 @@ Partial Module OpenSaveXML
     ''' </summary>
     ''' <param name="FilePath">filepath from .cd2pc file</param>
     Public Sub XMLReader(ByVal FilePath As String)
-        ' These four values are declared once, not per element, so an element lacking Index,
-        ' Index_m or Value passes on the value left by an earlier element.
+        ' These four values are declared once and cleared for each element, so an element lacking
+        ' Index, Index_m or Value does not pass on the value left by an earlier element.
         Dim Varname As String = ""
         Dim ParaIndex As String = ""
         Dim ParaIndex_m As String = ""
@@ -31,6 +31,7 @@ Partial Module OpenSaveXML
         Dim XReader As XmlReader = New XmlTextReader(FilePath) With {.XmlResolver = Nothing}
 
         With XReader
+          Try
             While (.Read())
                 Select Case .NodeType
 
@@ -40,6 +41,9 @@ Partial Module OpenSaveXML
                             ' Read the element name before moving to the attributes, because after
                             ' MoveToNextAttribute .Name returns the attribute name.
                             Varname = .Name
+                            ParaIndex = ""
+                            ParaIndex_m = ""
+                            ParaValue = ""
                             While (.MoveToNextAttribute())
 
                                 If .Name = "Index" Then
@@ -72,7 +76,9 @@ Partial Module OpenSaveXML
                 End Select
 
             End While
+          Finally
             .Close()
+          End Try
         End With
 
     End Sub
