@@ -11,6 +11,10 @@ Partial Module OpenSaveXML
         If InStr(Input, "Empty") > 0 Then
             Return System.Drawing.Color.Empty
         End If
+        ' A named or known colour prints as "Color [Name]", also with no channel fields.
+        If InStr(Input, "=") = 0 Then
+            Return System.Drawing.Color.FromName(Trim(Replace(Mid(Input, InStr(Input, "[") + 1), "]", "")))
+        End If
         Dim Alpha As Byte
         Dim Red As Byte
         Dim Green As Byte
