@@ -885,7 +885,7 @@ Partial Module OpenSaveXML
             .WriteStartElement("Keyboard")
             .WriteStartElement("KeyboardKonfKanal")
             .WriteAttributeString("Type", "Byte")
-            .WriteAttributeString("Value", Variable.ProzessorKonfKanal.ToString)
+            .WriteAttributeString("Value", Variable.KeyboardKonfKanal.ToString)
             .WriteEndElement()
             For i As Integer = 1 To 6
                 .WriteStartElement("Channel_" & i.ToString)

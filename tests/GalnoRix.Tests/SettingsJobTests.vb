@@ -38,6 +38,7 @@ Public Class SettingsJobTests
         Variable.RotaryFaktor(2) = 1.5
         Variable.blnMessdatum(3) = True
         Variable.ckbTz_text(1) = ","
+        Variable.ProzessorKonfKanal = 2 : Variable.KeyboardKonfKanal = 4
         Variable.UserShortCuts(12).SCKeys(Keys.ControlKey) = True
         Variable.UserShortCuts(12).SCKeys(Keys.F5) = True
         Variable.strConfSavePath = Datei
@@ -46,12 +47,14 @@ Public Class SettingsJobTests
         Variable.RotaryFaktor(2) = 0
         Variable.blnMessdatum(3) = False
         Variable.ckbTz_text(1) = ""
+        Variable.KeyboardKonfKanal = 0
         Tabelle()
         Haupt.OpenFile(Datei)
 
         Assert.Equal(1.5, Variable.RotaryFaktor(2))
         Assert.True(Variable.blnMessdatum(3))
         Assert.Equal(",", Variable.ckbTz_text(1))
+        Assert.Equal(4, CInt(Variable.KeyboardKonfKanal))
         Assert.Equal({17, 116}, Enumerable.Range(0, 256).Where(Function(k) Variable.UserShortCuts(12).SCKeys(k)))
         Assert.Equal("GalnoRix Interface - " & IO.Path.GetFileName(Datei), Haupt.Text)
     End Sub
