@@ -105,7 +105,7 @@ Partial Module STEUERFUNKTION
         ' PX follows the decimal count so the rotary calculation below returns to raw counts. A
         ' count above 5 still divides by 10^count but shows two decimals.
         Select Case tempMitutoyo(14)
-            Case 0 : Typ2 = wholevalue.ToString("####0.00") : PX = 1 : MITFormat(Ka) = "####0.00"
+            Case 0 : Typ2 = wholevalue.ToString("####0.00") : PX = 0.01 : MITFormat(Ka) = "####0.00"
             Case 1 : Typ2 = wholevalue.ToString("####0.0") : PX = 0.1 : MITFormat(Ka) = "####0.0"
             Case 2 : Typ2 = wholevalue.ToString("####0.00") : PX = 1 : MITFormat(Ka) = "####0.00"
             Case 3 : Typ2 = wholevalue.ToString("####0.000") : PX = 10 : MITFormat(Ka) = "####0.000"
