@@ -570,15 +570,15 @@ Partial Module STEUERFUNKTION
 
                     ReceiveError = False
 
+                    For idx = 1 To 6
+                        blnProcessed(idx) = False
+                    Next
+
+                    Call Abtastrate()
+
+                    Call GetAdapterType()
+
                 End If
-
-                For idx = 1 To 6
-                    blnProcessed(idx) = False
-                Next
-
-                Call Abtastrate()
-
-                Call GetAdapterType()
 
             End If
 
@@ -667,7 +667,7 @@ Partial Module STEUERFUNKTION
                     outBuff(Cnt + 2) = BluetoothATCommand(Cnt)
                 Next
 
-                If (SendReceivePacket(outBuff, BluetoothATCommand.Length + 4, inBuff, count, 1000, 1000) = 1) Then
+                If (SendReceivePacket(outBuff, BluetoothATCommand.Length + 2, inBuff, count, 1000, 1000) = 1) Then
                     If (count <> 5) Or (inBuff(0) <> &H7FS) Then
 
                     End If
