@@ -15,9 +15,9 @@ Partial Module STEUERFUNKTION
         ' write is blocked stays pending.
         Dim writenabled(4) As Boolean
         writenabled(1) = True : writenabled(2) = True : writenabled(3) = True : writenabled(4) = True
-        ' Both version parts are tested on their own, so the block applies only when MSB is at
-        ' most 2 and LSB at most 21. For example, 2.21 blocks adapter channels and 2.22 does not.
-        If (FirmwareVersionMSB <= 2) And (FirmwareVersionLSB <= 21) Then
+        ' The version is compared as a whole, so the block applies when MSB is below 2, or MSB is
+        ' 2 and LSB at most 21. For example, 2.21 blocks adapter channels and 2.22 does not.
+        If (FirmwareVersionMSB < 2) Or ((FirmwareVersionMSB = 2) And (FirmwareVersionLSB <= 21)) Then
             writenabled(1) = Not IsAdapter(1)
             writenabled(2) = Not IsAdapter(2)
             writenabled(3) = Not IsAdapter(3)
