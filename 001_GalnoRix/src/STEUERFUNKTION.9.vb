@@ -5,7 +5,7 @@ Partial Module STEUERFUNKTION
 
     Public Sub Drehzahlzeiten()
         Try
-            ' Re-entry guard. The flag is cleared only at the end of the Try block.
+            ' Re-entry guard. The flag is cleared at the end of the Try block and in the Catch block.
             If blnDrehRoutineBusy = True Then Exit Sub
             blnDrehRoutineBusy = True
             Dim Delta1 As Decimal
@@ -29,9 +29,9 @@ Partial Module STEUERFUNKTION
             If CCPR1 - CCPR1vor >= 0 Then
                 Delta1 = CCPR1 - CCPR1vor
             Else
-                ' Adds 65535 when the 16-bit capture counter wraps. Example: previous 65000,
-                ' current 500 gives 500 - 65000 + 65535 = 1035.
-                Delta1 = CCPR1 - CCPR1vor + 65535
+                ' Adds 65536 when the 16-bit capture counter wraps. Example: previous 65000,
+                ' current 500 gives 500 - 65000 + 65536 = 1036.
+                Delta1 = CCPR1 - CCPR1vor + 65536
             End If
             If Delta1 <> 0 Then
                 If DrehzahlStatus1 = 2 Then
@@ -92,7 +92,7 @@ Partial Module STEUERFUNKTION
             If CCPR2 - CCPR2vor >= 0 Then
                 Delta2 = CCPR2 - CCPR2vor
             Else
-                Delta2 = CCPR2 - CCPR2vor + 65535
+                Delta2 = CCPR2 - CCPR2vor + 65536
             End If
             If Delta2 <> 0 Then
                 If DrehzahlStatus2 = 2 Then
@@ -135,6 +135,7 @@ Partial Module STEUERFUNKTION
             GlobalSensor(2) = mom.ToString
             blnDrehRoutineBusy = False
         Catch ex As Exception
+            blnDrehRoutineBusy = False
             MessageBox.Show(ex.Message)
         End Try
     End Sub
