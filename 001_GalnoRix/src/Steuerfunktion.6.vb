@@ -104,6 +104,7 @@ Partial Module STEUERFUNKTION
                     Exit Sub
                 End If
         End Select
+        TrafficManagerBusy = False
     End Sub
 
 End Module
