@@ -28,7 +28,7 @@ Public Class Tcp_Client
             _Port = value
         End Set
     End Property
-    Private Shared _SendTimeout As Boolean = False
+    Private Shared _SendTimeout As Integer = 0
     <System.ComponentModel.Description("No Delay")> _
     Public Property SendTimeout() As Integer
         Get
@@ -97,8 +97,8 @@ Public Class Tcp_Client
             If tcpClient IsNot Nothing Then
                 If tcpClient.Connected Then
                     tcpClient.Client.Disconnect(True)
-                    tcpClient.Close()
                 End If
+                tcpClient.Close()
             End If
             tcpClient = New TcpClient()
             ' The options must be applied before Connect to take effect on this connection.
@@ -165,8 +165,8 @@ Public Class Tcp_Client
     Private Sub Receive() 'Receiving part
         If _ClientOn = False Then Return
         Try
-            ' This loop ends only through an exception, including the thread abort from
-            ' CloseConnection.
+            ' This loop ends through an exception, including the thread abort from
+            ' CloseConnection, or when this thread closes the connection itself.
             Do While True
 
                 If MyStream.CanRead Then
@@ -210,6 +210,7 @@ Public Class Tcp_Client
                     Console.WriteLine("cannot read data from this stream")
                     CloseConnection()
                     RaiseEvent Disconnected()
+                    Exit Do
                 End If
                 Thread.Sleep(1) 'Small sleep to prevent CPU-Overload, you can reduce it to ... maybe 25ms i've tested 1 for years and never found a CPU-Overload problem
                 ' Readable with a zero-byte peek means the remote side closed. Peek leaves any
@@ -219,6 +220,8 @@ Public Class Tcp_Client
                     If tcpClient.Client.Receive(checkConn, SocketFlags.Peek) = 0 Then
                         'Client Disconnected
                         CloseConnection()
+                        RaiseEvent Disconnected()
+                        Exit Do
                     End If
                 End If
             Loop 'Keep getting data until the socket has been closed
@@ -233,9 +236,11 @@ Public Class Tcp_Client
         ' Repeated calls do nothing once the client is off.
         If _ClientOn = False Then Return 'If we already have closed the connection for some reason you don't want anything in here
         Try
-            ' When called from the receive thread, Abort throws ThreadAbortException on that
-            ' thread at once. The rest of this Try is skipped and the Catch runs.
-            SC.Abort()
+            ' The receive thread is aborted only when another thread closes the connection;
+            ' when called from the receive thread, the rest of this Try still runs.
+            If SC IsNot Nothing AndAlso SC IsNot Thread.CurrentThread Then
+                SC.Abort()
+            End If
             SC = Nothing
             MyStream.Dispose() 'Close stream
             tcpClient.Client.Disconnect(True)
