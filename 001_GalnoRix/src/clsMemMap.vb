@@ -31,7 +31,7 @@ Public Class clsMemMap
     Private Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As Int32, ByVal dwMilliseconds As Int32) As Int32
     Private Declare Function InterlockedExchange Lib "kernel32" (ByVal Target As Int32, ByVal Value As Int32) As Int32
     Private Declare Function InterlockedCompareExchange Lib "kernel32" (ByVal Target As Int32, ByVal Value As Int32, ByVal Comperand As Int32) As Int32
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
 #End Region
 
 #Region "内存保护常数定义"
@@ -113,7 +113,7 @@ Public Class clsMemMap
 
         ' Size is passed as the low 32 bits and the high part is 0, so the block is always under 4
         ' GB.
-        mapHandle = CreateFileMapping(0, IntPtr.Zero, PAGE_READWRITE, 0, Size, temp)
+        mapHandle = CreateFileMapping(-1, IntPtr.Zero, PAGE_READWRITE, 0, Size, temp)
 
         If mapHandle = 0 Then
             Throw New Exception("FileMapping:" & Name & " error:" & GetLastError.ToString)
@@ -121,7 +121,7 @@ Public Class clsMemMap
 
         ' A nonzero handle with ERROR_ALREADY_EXISTS means an existing block was opened rather
         ' than a new one created.
-        If GetLastError() = ERROR_ALREADY_EXISTS Then
+        If Marshal.GetLastWin32Error() = ERROR_ALREADY_EXISTS Then
             IsNew = False
         End If
 
@@ -178,7 +178,7 @@ Public Class clsMemMap
                 Catch ex As Exception
                     ' GetProcessById throws when no process has that id, so a lock left by a
                     ' process that has exited is cleared here.
-                    interUnlock(offset)
+                    InterlockedCompareExchange(mapAddress + offset, 0, temp)
                 End Try
             End If
         End While
@@ -267,7 +267,7 @@ Public Class clsMemMap
     End Sub
 
     Public Function readIntArray(ByVal offset As Int32, ByVal size As Int32) As Int32()
-        Dim tmp(size) As Int32
+        Dim tmp(size - 1) As Int32
 
         Marshal.Copy(New IntPtr(mapAddress + offset), tmp, 0, size)
 

@@ -4,6 +4,7 @@
  * another process can open the same name; views are mapped below 2 GB (MAP_32BIT), because
  * clsMemMap keeps the address in an Int32. Mono loads it as libkernel32.so beside the program. */
 #define _GNU_SOURCE
+#include <errno.h>
 #include <fcntl.h>
 #include <stdio.h>
 #include <string.h>
@@ -14,7 +15,8 @@
 #define ERROR_ALREADY_EXISTS 183
 #define MAX_HANDLES 256
 
-static __thread int last_error;
+/* Kept in errno, where Mono reads the last error of a Declare (Marshal.GetLastWin32Error). */
+#define last_error errno
 static struct { int fd; size_t size; } handles[MAX_HANDLES];
 static struct { void *addr; size_t size; } views[MAX_HANDLES];
 
