@@ -33,6 +33,7 @@ Partial Public Class frmCamera
                     P1 = UnTransferPoint(PointDL1)
                     Dim P2 As New Point(CHXOFFSET + CInt(0.5 * picVideo.Size.Width), CHYOFFSET + CInt(0.5 * picVideo.Size.Height))
                     g.DrawLine(MyPen, P1, P2)
+                    MyPen.Dispose()
                     ' g is disposed here, so the caller must not draw with it after this call. The
                     ' same holds in AngleLines and CircleLines.
                     g.Dispose()
@@ -43,6 +44,7 @@ Partial Public Class frmCamera
                     P1 = UnTransferPoint(PointDL1)
                     P2 = UnTransferPoint(PointDL2)
                     g.DrawLine(MyPen, P1, P2)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case Is > 3
                     Exit Sub
@@ -68,6 +70,7 @@ Partial Public Class frmCamera
                     Dim P2 As New Point(CHXOFFSET + CInt(0.5 * picVideo.Size.Width), CHYOFFSET + CInt(0.5 * picVideo.Size.Height))
                     P1 = UnTransferPoint(PointAL1)
                     g.DrawLine(MyPen, P1, P2)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 3
                     Dim MyPen As New Pen(Farbe, Thickness)
@@ -75,6 +78,7 @@ Partial Public Class frmCamera
                     P1 = UnTransferPoint(PointAL1)
                     P2 = UnTransferPoint(PointAL2)
                     g.DrawLine(MyPen, P1, P2)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 4
                     Dim MyPen As New Pen(Farbe, Thickness)
@@ -85,6 +89,7 @@ Partial Public Class frmCamera
                     g.DrawLine(MyPen, P1, P2)
                     Dim P4 As New Point(CHXOFFSET + CInt(0.5 * picVideo.Size.Width), CHYOFFSET + CInt(0.5 * picVideo.Size.Height))
                     g.DrawLine(MyPen, P3, P4)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 5
                     Dim MyPen As New Pen(Farbe, Thickness)
@@ -95,6 +100,7 @@ Partial Public Class frmCamera
                     P4 = UnTransferPoint(PointAL4)
                     g.DrawLine(MyPen, P1, P2)
                     g.DrawLine(MyPen, P3, P4)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 6
                     Exit Sub
@@ -120,6 +126,7 @@ Partial Public Class frmCamera
                     P1 = UnTransferPoint(PointC1)
                     g.DrawLine(MyPen, P1.X + Halb, P1.Y + Halb, P1.X - Halb, P1.Y - Halb)
                     g.DrawLine(MyPen, P1.X - Halb, P1.Y + Halb, P1.X + Halb, P1.Y - Halb)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 3
                     Dim MyPen As New Pen(Farbe, Thickness)
@@ -130,6 +137,7 @@ Partial Public Class frmCamera
                     g.DrawLine(MyPen, P1.X - Halb, P1.Y + Halb, P1.X + Halb, P1.Y - Halb)
                     g.DrawLine(MyPen, P2.X + Halb, P2.Y + Halb, P2.X - Halb, P2.Y - Halb)
                     g.DrawLine(MyPen, P2.X - Halb, P2.Y + Halb, P2.X + Halb, P2.Y - Halb)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 4
                     Dim MyPen As New Pen(Farbe, Thickness)
@@ -155,6 +163,7 @@ Partial Public Class frmCamera
                         Dim MyRect As New Rectangle(CInt(P4.X - VideoCircleRadiusTrans), CInt(P4.Y - VideoCircleRadiusTrans), CInt(2 * VideoCircleRadiusTrans), CInt(2 * VideoCircleRadiusTrans))
                         g.DrawEllipse(MyPen, MyRect)
                     End If
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 5
                     Exit Sub
@@ -178,7 +187,7 @@ Partial Public Class frmCamera
         Stopp = SourceRGB.Length
 
         'SourceBAW erzeugen
-        Dim SourceBAW(SourceRGB.Length) As Byte
+        Dim SourceBAW(SourceRGB.Length - 1) As Byte
 
         ' TotalProcessorTime counts CPU time of the whole process, so the printed seconds include
         ' work on other threads.
@@ -282,10 +291,10 @@ Partial Public Class frmCamera
                     'Convert Values to RGB
                     Dim n As Integer
                     For n = 1 To 4
-                        U(n) = CShort(PixelArray(n) - 240)
-                        m_R(n) = CShort(CShort(U(n) + Y0) + Y0)
-                        m_G(n) = CShort(CShort(PixelArray(n) - Y0) + 112)
-                        m_B(n) = CShort(CShort(U(n) + Y1) + Y1)
+                        U(n) = CShort(PixelArray(n) - 256)
+                        m_R(n) = CShort(CShort(U(n) + Y1) + Y1)
+                        m_G(n) = CShort(CShort(PixelArray(n) - Y0) + 128)
+                        m_B(n) = CShort(CShort(U(n) + Y0) + Y0)
                         ' Results are held to 16..235, so the later CByte never sees a value
                         ' outside 0..255.
                         If m_R(n) > 235 Then m_R(n) = 235
