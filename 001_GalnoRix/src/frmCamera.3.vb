@@ -621,8 +621,8 @@ Partial Public Class frmCamera
             ' DoEvents runs queued window messages, so other handlers of this form can run before
             ' the draw.
             Application.DoEvents()
-            GraphicsContext.DrawImage(Input, 0, 0, TargetSize.Width + WidthDiff, TargetSize.Height + HeightDiff)
             GraphicsContext.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+            GraphicsContext.DrawImage(Input, 0, 0, TargetSize.Width + WidthDiff, TargetSize.Height + HeightDiff)
             GraphicsContext.Dispose()
         End Using
 
