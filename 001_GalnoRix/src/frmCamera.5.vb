@@ -66,7 +66,7 @@ Partial Public Class frmCamera
         ''' </summary>
         Public Function SaveImage(Optional ByVal ImgFormat As Integer = 2) As Boolean
             Try
-                Dim camimg = New Bitmap(_img)
+                Using camimg As New Bitmap(_img)
                 'Bitmap
                 If ImgFormat = 1 Then camimg.Save(_filename, System.Drawing.Imaging.ImageFormat.Bmp)
                 'jpg
@@ -81,6 +81,7 @@ Partial Public Class frmCamera
                 Else
                     Return False
                 End If
+                End Using
             Catch ex As Exception
                 MessageBox.Show(ex.Message.ToString, "Info")
             End Try
@@ -123,6 +124,9 @@ Partial Public Class frmCamera
         ' Crosshair position at the start of the measurement.
         RememberCHPosition = New Drawing.Point(CHXOFFSET, CHYOFFSET)
 
+        mnuChannelAssignment.Checked = False
+        mnuEdgeFinder.Checked = False
+        mnuOffset.Checked = False
         SettingDistanceStage = 1
     End Sub
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -298,6 +302,9 @@ Partial Public Class frmCamera
         strDescription = strfrmCamera(62)
         RememberCHPosition = New Drawing.Point(CHXOFFSET, CHYOFFSET)
 
+        mnuChannelAssignment.Checked = False
+        mnuEdgeFinder.Checked = False
+        mnuOffset.Checked = False
         SettingAngleStage = 1
     End Sub
 
@@ -353,7 +360,7 @@ Partial Public Class frmCamera
 
             ' Equal slopes mean parallel bisectors (collinear or coincident points), so there is
             ' no single intersection.
-            If a1 = a2 Then
+            If (Point1(2) = Point2(2)) = (Point1(2) = Point3(2)) AndAlso a1 = a2 Then
                 If withwarning = True Then
                     MsgBox(strfrmCircleCenterFinder(40), MsgBoxStyle.OkOnly)
                 End If
@@ -369,11 +376,11 @@ Partial Public Class frmCamera
             If IsHorizontalLine Then
                 ' A vertical bisector fixes the centre X at the chord midpoint. The other bisector
                 ' then gives Y.
-                If a1 = 0 Then
+                If Point1(2) = Point2(2) Then
                     VideoCircleCenter(1) = (Point1(1) + Point2(1)) / 2
                     VideoCircleCenter(2) = a2 * VideoCircleCenter(1) + b2
                 End If
-                If a2 = 0 Then
+                If Point1(2) = Point3(2) Then
                     VideoCircleCenter(1) = (Point1(1) + Point3(1)) / 2
                     VideoCircleCenter(2) = a1 * VideoCircleCenter(1) + b1
                 End If
@@ -397,6 +404,9 @@ Partial Public Class frmCamera
         ClearScreen()
         strDescription = strfrmCamera(70)
         RememberCHPosition = New Drawing.Point(CHXOFFSET, CHYOFFSET)
+        mnuChannelAssignment.Checked = False
+        mnuEdgeFinder.Checked = False
+        mnuOffset.Checked = False
         SettingCircleStage = 1
     End Sub
 End Class

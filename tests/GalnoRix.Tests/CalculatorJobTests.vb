@@ -215,6 +215,12 @@ Public Class CalculatorJobTests
                        Assert.Equal({"0", "0", "6", "3"}, {f.txtXm.Text, f.txtYm.Text, f.txtGD.Text, f.txtR.Text})
                        f.txtP2X.Text = "0" : f.txtP2Y.Text = "3"
                        Assert.Equal(T(38), Meldung(Sub() Klicken(f, T(28))))
+                       ' A horizontal and a vertical chord: the corners of a right triangle.
+                       f.txtP1X.Text = "0" : f.txtP1Y.Text = "0"
+                       f.txtP2X.Text = "6" : f.txtP2Y.Text = "0"
+                       f.txtP3X.Text = "0" : f.txtP3Y.Text = "8"
+                       Assert.Equal("", Meldung(Sub() Klicken(f, T(28))))
+                       Assert.Equal({"3", "4", "10", "5"}, {f.txtXm.Text, f.txtYm.Text, f.txtGD.Text, f.txtR.Text})
                    End Using
                End Sub)
     End Sub
