@@ -45,13 +45,15 @@ Partial Public Class frmCamera
         Handle = w32.GetCaptureHandle(0)
         mnuStartCamera.Enabled = False
 
-        ' Without a handle, Stop stays disabled and Start is not enabled again, but the worker
-        ' threads are still started.
+        ' Without a handle, Stop stays disabled and Start is enabled again. The worker threads are
+        ' still started but leave at once.
         If Handle.Equals(IntPtr.Zero) = False Then
             mnuStopCamera.Enabled = True
             CameraDisposed = False
             lblCameraConnected.Image = CameraOnBMP
         Else
+            CameraDisposed = True
+            mnuStartCamera.Enabled = True
             lblCameraConnected.Image = CameraOffBMP
         End If
 
@@ -80,6 +82,13 @@ Partial Public Class frmCamera
 
     Public Sub StopCamera() '= mnuStopCamera_Click
 
+        ' Controls are only set on the UI thread, so a call from a worker is posted there.
+        If Me.InvokeRequired Then
+            CameraDisposed = True
+            Me.BeginInvoke(New dlgUpdateUI(AddressOf StopCamera))
+            Exit Sub
+        End If
+
         ' Nothing is stopped when there is no capture handle.
         If w32.GetHandle.Equals(IntPtr.Zero) = False Then
             Try
@@ -98,6 +107,9 @@ Partial Public Class frmCamera
                 mnuStopCamera.Enabled = False
             Catch
                 w32.DisposeConnection()
+                lblCameraConnected.Image = CameraOffBMP
+                mnuStartCamera.Enabled = True
+                mnuStopCamera.Enabled = False
             End Try
         End If
 
@@ -119,6 +131,7 @@ Partial Public Class frmCamera
                     If VideoDecode = True Then
                         'Dekodieren bei YUY2, I420, YVU9
                         'try to get the bitmap from memory
+                        If CompressedBMP IsNot Nothing AndAlso CompressedBMP IsNot picVideo.Image Then CompressedBMP.Dispose()
                         CompressedBMP = New Bitmap(frameWidth, frameHight, Imaging.PixelFormat.Format24bppRgb)
                         Dim rect As Rectangle = New Rectangle(0, 0, frameWidth, frameHight)
                         'the bitmap already has preset pixel format
@@ -206,6 +219,7 @@ Partial Public Class frmCamera
                         End Select
 
                         Dim ZoomBitmap As Bitmap = UnscaledBitmap(cloneBitmap, picMagnify.Size) 'Zoom-Funktion
+                        If ZoomBitmap IsNot cloneBitmap Then cloneBitmap.Dispose()
                         Dim g As Graphics = Graphics.FromImage(ZoomBitmap)
                         Dim point2 As Point
                         point2.X = picMagnify.Width / 2
@@ -228,7 +242,7 @@ Partial Public Class frmCamera
 
                         g2.Dispose()
 
-                        picMagnify.Image = ZoomBitmap
+                        ShowImage(picMagnify, ZoomBitmap)
                         ' For example, a 200-pixel wide picMagnify with CHFOCUS 68 gives a
                         ' magnification of 2.94.
                         CHMAGNIFICATION = Math.Round(picMagnify.Width / CHFOCUS, 2)
@@ -253,7 +267,7 @@ Partial Public Class frmCamera
                             End Select
 
                             GraphicsOnImage(ScaledBitmap)
-                            picVideo.Image = ScaledBitmap
+                            ShowImage(picVideo, ScaledBitmap)
                             'This bitmap is the same size as the target so not disposable!
                         Else 'Variante 2: Schnellere Darstellung bei BMP.Size.Width * BMP.Size.Height < picVideo.Size.Width * picVideo.Size.Height
                             Select Case Rotate180Flip
@@ -269,7 +283,7 @@ Partial Public Class frmCamera
 
                             Dim ScaledBitmap As Bitmap = UnscaledBitmap(BMP, picVideo.Size)
                             GraphicsOnImage(ScaledBitmap)
-                            picVideo.Image = ScaledBitmap
+                            ShowImage(picVideo, ScaledBitmap)
                         End If
 
                     Case True
@@ -289,6 +303,7 @@ Partial Public Class frmCamera
                             'Faktor BMP.Size.Width / picVideo.Size.Width
                             Dim cloneBitmap As Bitmap = CompressedBMP.Clone(theRectangle, thePixelFormat)
                             Dim ZoomBitmap As Bitmap = UnscaledBitmap(cloneBitmap, picMagnify.Size)
+                            If ZoomBitmap IsNot cloneBitmap Then cloneBitmap.Dispose()
                             Dim g As Graphics = Graphics.FromImage(ZoomBitmap)
                             Dim point2 As Point
                             point2.X = picMagnify.Width / 2
@@ -306,7 +321,7 @@ Partial Public Class frmCamera
                             g2.Dispose()
                             '--
 
-                            picMagnify.Image = ZoomBitmap
+                            ShowImage(picMagnify, ZoomBitmap)
                             CHMAGNIFICATION = Math.Round(picMagnify.Width / CHFOCUS, 2)
 
                             Dim a1 As Integer = picVideo.Size.Width * picVideo.Size.Height
@@ -315,11 +330,11 @@ Partial Public Class frmCamera
                             If a1 < a2 Then 'Vorteil Speicherbedarf und Rechenzeit für die Verkleinerung des Bildes
                                 Dim ScaledBitmap As Bitmap = UnscaledBitmap(CompressedBMP, picVideo.Size) 'picvideo
                                 GraphicsOnImage(ScaledBitmap)
-                                picVideo.Image = ScaledBitmap
+                                ShowImage(picVideo, ScaledBitmap)
                             Else
                                 Dim ScaledBitmap As Bitmap = UnscaledBitmap(CompressedBMP, picVideo.Size)
                                 GraphicsOnImage(ScaledBitmap)
-                                picVideo.Image = ScaledBitmap
+                                ShowImage(picVideo, ScaledBitmap)
                             End If
 
                     End Select
@@ -349,6 +364,19 @@ Partial Public Class frmCamera
 
     Private Sub RefreshSteps()
         lblSteps.Text = VideoCHSTEPS.ToString
+    End Sub
+
+    Private Delegate Sub dlgShowImage(ByVal Box As PictureBox, ByVal NewImage As Image)
+
+    Private Sub ShowImage(ByVal Box As PictureBox, ByVal NewImage As Image)
+        ' The picture box is set on the UI thread, and the image it showed before is released.
+        If Box.InvokeRequired Then
+            Box.Invoke(New dlgShowImage(AddressOf ShowImage), Box, NewImage)
+            Exit Sub
+        End If
+        Dim OldImage As Image = Box.Image
+        Box.Image = NewImage
+        If OldImage IsNot Nothing AndAlso OldImage IsNot NewImage Then OldImage.Dispose()
     End Sub
 
     Private Sub CallStartCamera(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
@@ -443,6 +471,14 @@ Partial Public Class frmCamera
             ' Copies the frame data into the buffer,
             ' then decode the video frame, once the ProcessBitmap subroutine is called.
 
+            ' A frame with no bytes stops the camera.
+            If hdr.dwBytesUsed = 0 Then
+                Beep()
+                'no bytes returned, frame data may have been destroyed during processing (ProcessBitmap is the frame decoder)
+                StopCamera()
+                Exit Sub
+            End If
+
             VideoDecode = False
 
             Select Case Compression
@@ -482,14 +518,6 @@ Partial Public Class frmCamera
                     System.Runtime.InteropServices.Marshal.Copy(hdr.lpData, rgbArray, 0, YUY2bytes)
 
             End Select
-
-
-            ' A frame with no bytes stops the camera.
-            If hdr.dwBytesUsed = 0 Then
-                Beep()
-                'no bytes returned, frame data may have been destroyed during processing (ProcessBitmap is the frame decoder)
-                StopCamera()
-            End If
 
 
             lblResolutionValue.Text = frameWidth.ToString & " x " & frameHight.ToString
@@ -635,6 +663,7 @@ Bildschwenk:
         End Select
 
         ' The caller's Graphics is disposed here and must not be used afterwards.
+        MyPen.Dispose()
         g.Dispose()
 
     End Sub
@@ -645,6 +674,8 @@ Bildschwenk:
         Dim SB As New SolidBrush(Farbe)
         Dim Form1Font As New Font(TextFont, Groesse, MyFontStyle)
         g.DrawString(Text, Form1Font, SB, MyPoint)
+        SB.Dispose()
+        Form1Font.Dispose()
         ' The caller's Graphics is disposed here as well.
         g.Dispose()
     End Sub
@@ -663,6 +694,7 @@ Bildschwenk:
                     Dim LPoint As New Point(CHXOFFSET + CInt(0.5 * picVideo.Size.Width), CHYOFFSET + CInt(0.5 * picVideo.Size.Height))
                     Dim RPoint As Point = UnTransferPoint(PointSL1)
                     g.DrawLine(MyPen, RPoint, LPoint)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case 3 'Methode 5.00 Version V0726
                     Dim MyPen As New Pen(Farbe, Thickness)
@@ -670,6 +702,7 @@ Bildschwenk:
                     Dim RPoint As Point = UnTransferPoint(PointSL2)
 
                     g.DrawLine(MyPen, LPoint, RPoint)
+                    MyPen.Dispose()
                     g.Dispose()
                 Case Is > 3
                     Exit Sub

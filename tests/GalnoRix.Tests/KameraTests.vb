@@ -14,18 +14,16 @@ Partial Public Class Programmlauf
     End Function
 
     ''' <summary>
-    ''' Kamera as the menu opens it (a worker, then BeginInvoke). The camera is paused as the window
-    ''' is shown, as minimising pauses it: without a capture driver the grabber would otherwise end
-    ''' at its first grab (Mono has no user32 SendMessageTimeout), and closing would find no threads
-    ''' to stop. Returns the title, the X channel list's length and the Y selection once they run.
+    ''' Kamera as the menu opens it (a worker, then BeginInvoke). Without a capture driver the camera
+    ''' stays off: its threads leave at once and Start can be clicked again. Returns the title, the X
+    ''' channel list's length and the Y selection then.
     ''' </summary>
     Public Function KameraOeffnen() As String
         Hauptfenster.Invoke(Sub()
                                 Kamera = GalnoRix.My.MyProject.Forms.frmCamera
-                                AddHandler Kamera.Shown, Sub() GetType(frmCamera).GetField("CameraPaused", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Kamera, True)
                                 Hauptfenster.mnuCamera.PerformClick()
                             End Sub)
-        If Not Warten(Function() Variable.IsfrmCameraLoaded AndAlso KameraThreads().All(Function(t) t IsNot Nothing AndAlso t.IsBusy)) Then Return "threads not running"
+        If Not Warten(Function() Variable.IsfrmCameraLoaded AndAlso Kamera.mnuStartCamera.Enabled AndAlso KameraThreads().All(Function(t) t IsNot Nothing AndAlso Not t.IsBusy)) Then Return "camera not off"
         Return CStr(Hauptfenster.Invoke(Function() Kamera.Text & "|" & Kamera.cmbX.Items.Count & "|" & Kamera.cmbY.SelectedIndex))
     End Function
 
@@ -49,6 +47,7 @@ Public Class KameraTests
 
     <Fact>
     Public Sub Kamera_LaedtMitTextenUndSchliesstSeineThreads()
+        Assert.True(P.Programm.Initialisiert(), "device not initialised")
         Assert.Equal("Optischer Kantentaster|6|1", P.Programm.KameraOeffnen())
         Assert.True(P.Programm.KameraSchliessen(), "closing left the camera loaded or its threads running")
     End Sub
