@@ -111,7 +111,7 @@ Partial Public Class frmProzessor
             If blnAbsAll(x) = True Then
                 ' Kanal was already swapped above. Skipping it here keeps it from being swapped
                 ' back.
-                If x <> Kanal Then
+                If x <> Kanal AndAlso blnAbsolute(x) <> blnAbsolute(Kanal) Then
                     ' Linked channels take Kanal's new mode, and their swap direction follows that
                     ' new mode rather than their own previous one.
                     blnAbsolute(x) = blnAbsolute(Kanal)
