@@ -65,7 +65,7 @@ Partial Public Class frmProzessor
                     'Weiter mit dem Schließen des Fensters
                 Case MsgBoxResult.No
                     Rueckgaengig()
-                    Me.Close()
+                    e.Cancel = False
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
