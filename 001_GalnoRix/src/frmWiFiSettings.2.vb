@@ -792,7 +792,7 @@ Partial Public Class frmWiFiSettings
         For i = 0 To 3
 
             WifiReceiveRequestFlag = True
-            WifiWaitingLoop(WifiReceiveRequestFlag, 1000)
+            If Not WifiWaitingLoop(WifiReceiveRequestFlag, 1000) Then Return UPDReceivedArray
             ' The chunk number sits in bits 4 and 5 of byte 63 (0 to 3). Each chunk carries 60
             ' data bytes from bytes 2 to 61, and byte 62 holds the total length, which is kept per
             ' chunk in slots 250 to 253.
