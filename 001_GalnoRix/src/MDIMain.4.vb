@@ -104,7 +104,7 @@ Partial Friend Class MDIMain
         '****************************************************************************************************
         '****************************************************************************************************
         '****************************************************************************************************
-        If FirmwareVersionMSB >= 3 And FirmwareVersionLSB > 74 Then
+        If FirmwareVersionMSB > 3 Or (FirmwareVersionMSB = 3 And FirmwareVersionLSB > 74) Then
             If FirmwareVersionMSB = 7 And FirmwareVersionLSB = 89 Then          'Firmwareversion für USB only
             Else
                 ShowWifiSetRegistry(True)
@@ -404,9 +404,8 @@ Partial Friend Class MDIMain
                         Variable.FirmwareVersionMSB = DummyA(3)
                         Variable.FirmwareVersionLSB = DummyA(2)
 
-                        ' Major and minor are tested separately. For example, 3.05 fails because 5
-                        ' < 19, even though it is above 2.19.
-                        If Variable.FirmwareVersionMSB >= 2 And Variable.FirmwareVersionLSB >= 19 Then Variable.Leerlaeufe = 240
+                        ' The version is compared as a whole: 2.19 and newer, 3.05 too.
+                        If Variable.FirmwareVersionMSB > 2 Or (Variable.FirmwareVersionMSB = 2 And Variable.FirmwareVersionLSB >= 19) Then Variable.Leerlaeufe = 240
 
                         ' Str() puts a leading space before a positive number and CStr() does not,
                         ' so 3.75 reads "Firmware Version: 3.75".

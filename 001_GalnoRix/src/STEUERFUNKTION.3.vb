@@ -46,7 +46,7 @@ Partial Module STEUERFUNKTION
                 '...............................RECEIVE FROM USB..............................
                 '.............................................................................
 
-                If Not ((FirmwareVersionMSB >= 3) And (FirmwareVersionLSB > 74)) Then
+                If Not ((FirmwareVersionMSB > 3) Or ((FirmwareVersionMSB = 3) And (FirmwareVersionLSB > 74))) Then
 
                     'command = 117, length = 1
                     count = 19
@@ -135,7 +135,7 @@ Partial Module STEUERFUNKTION
 
                     ' Bytes 12 and 13 carry the zero commands for channels 5 and 6. Firmware that
                     ' fails this check is sent only 12 bytes, so those two commands do not go out.
-                    If (FirmwareVersionMSB >= 2) And (FirmwareVersionLSB >= 21) Then
+                    If (FirmwareVersionMSB > 2) Or ((FirmwareVersionMSB = 2) And (FirmwareVersionLSB >= 21)) Then
                         txcount = 14
                     Else
                         txcount = 12

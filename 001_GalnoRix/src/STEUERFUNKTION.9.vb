@@ -145,7 +145,7 @@ Partial Module STEUERFUNKTION
         Dim tt As Long
         Dim decSuccessTransferDiffMicroSec(6) As Long
         tt = System.DateTime.Now.Ticks
-        If FirmwareVersionMSB >= 3 And FirmwareVersionLSB > 74 Then
+        If FirmwareVersionMSB > 3 Or (FirmwareVersionMSB = 3 And FirmwareVersionLSB > 74) Then
             ' The eighth character of BinByte is the flag bit that the mask &HFE clears below.
             strSuccessTransfer(1) = Mid$(BinByte(emf_A(39)), 8, 1)
             strSuccessTransfer(2) = Mid$(BinByte(emf_A(41)), 8, 1)
@@ -248,9 +248,8 @@ Partial Module STEUERFUNKTION
 
                     FirmwareVersionMSB = InBuffer(3)
                     FirmwareVersionLSB = InBuffer(2)
-                    ' Major and minor parts are compared separately, not as one combined version
-                    ' number.
-                    If FirmwareVersionMSB >= 2 And FirmwareVersionLSB >= 19 Then
+                    ' The version is compared as one number: 2.19 and newer.
+                    If FirmwareVersionMSB > 2 Or (FirmwareVersionMSB = 2 And FirmwareVersionLSB >= 19) Then
                         Leerlaeufe = 240
                     End If
                     strFirmwareVersion = "Firmware Version:" & Str$(FirmwareVersionMSB) & "." & CStr(FirmwareVersionLSB)

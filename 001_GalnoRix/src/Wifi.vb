@@ -113,7 +113,7 @@ Module Wifi
 
         FirmwareVersionMSB = InBuffer(3)
         FirmwareVersionLSB = InBuffer(2)
-        If FirmwareVersionMSB >= 2 And FirmwareVersionLSB >= 19 Then
+        If FirmwareVersionMSB > 2 Or (FirmwareVersionMSB = 2 And FirmwareVersionLSB >= 19) Then
             Leerlaeufe = 240
         End If
         strFirmwareVersion = "Firmware Version:" & Str$(FirmwareVersionMSB) & "." & CStr(FirmwareVersionLSB)

@@ -464,9 +464,9 @@ Partial Friend Class frmSystemstatus
     Private Sub frmSystemstatus_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The MDI parent is set on each resize, not once at load.
         Me.MdiParent = My.Forms.MDIMain
-        ' With VB And, every test is evaluated. Firmware 3.80 gives 657; 7.80, 3.89, 3.74 and 2.99
-        ' give 637.
-        If Variable.FirmwareVersionMSB > 2 And Variable.FirmwareVersionLSB > 74 And Not Variable.FirmwareVersionMSB = 7 And Not Variable.FirmwareVersionLSB = 89 Then
+        ' With VB And, every test is evaluated. Firmware 3.80 and 4.10 give 657; 7.80, 3.89, 3.74
+        ' and 2.99 give 637.
+        If (Variable.FirmwareVersionMSB > 3 Or (Variable.FirmwareVersionMSB = 3 And Variable.FirmwareVersionLSB > 74)) And Not Variable.FirmwareVersionMSB = 7 And Not Variable.FirmwareVersionLSB = 89 Then
             Me.Width = Skaliert(657)
         Else
             Me.Width = Skaliert(637)

@@ -152,10 +152,10 @@ Partial Friend Class frmSystemstatus
             cmdKanal6zero.Visible = False
             cmdKanal6capt.Left = Skaliert(485)
             cmdKanal6capt.Width = Skaliert(120)
-            ' The enable checkboxes and the wider layout need both conditions. LSB must be above
-            ' &H4A, and neither MSB = 7 nor LSB = &H59 may hold, because the inner test combines
-            ' the two inequalities with And.
-            If Variable.FirmwareVersionLSB > &H4AS Then
+            ' The enable checkboxes and the wider layout need both conditions. The version must be
+            ' above 3.74 (&H4A), and neither MSB = 7 nor LSB = &H59 may hold, because the inner
+            ' test combines the two inequalities with And.
+            If Variable.FirmwareVersionMSB > 3 Or Variable.FirmwareVersionLSB > &H4AS Then
                 If Variable.FirmwareVersionMSB <> 7 And Variable.FirmwareVersionLSB <> &H59S Then
                     ' The frames and the command buttons are grown or moved by adding 20 to their
                     ' current values, not by setting absolute positions. Each pass through this
