@@ -100,7 +100,7 @@ Public Module Fenster
 End Module
 
 ''' <summary>
-''' The CNC calculators and measurements (issue 19), each through its window's own fields and
+''' The CNC calculators and measurements, each through its window's own fields and
 ''' buttons: cone, bolt hole circle, linear pattern, midpoint, circle centre, angle and length.
 ''' </summary>
 <Collection("Programmzustand")>

@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 Imports GalnoRix
 
 ''' <summary>
-''' Offset and tool tables, Excellon import, point collection and pantograph (issue 20), through
+''' Offset and tool tables, Excellon import, point collection and pantograph, through
 ''' their windows' controls and the processor as the display pass runs it.
 ''' </summary>
 <Collection("Programmzustand")>
