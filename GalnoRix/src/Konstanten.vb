@@ -1,5 +1,5 @@
 ''' <summary>
-''' Named values of the Excel menu events (CKmenueEvents) and of the display pass (STEUERFUNKTION.5).
+''' Named values of the Excel menu events (CKmenueEvents) and of the display pass (STEUERFUNKTION.ValueUpdate).
 ''' </summary>
 Module Konstanten
     Public Const LEDein As Boolean = True

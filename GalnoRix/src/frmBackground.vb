@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Borderless window inside MDIMain's client area; MDIMain shows it at start and keeps it
-''' centred when it is resized (MDIMain.3 and .4).
+''' centred when it is resized (MDIMain.Closing and MDIMain.Startup).
 ''' </summary>
 Friend Class frmBackground
     Inherits System.Windows.Forms.Form

@@ -6,7 +6,7 @@ Friend Class frmBluetoothSettings
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Asks the poll loop (STEUERFUNKTION.3) to send BTModeFlagCommand to the device again; the
+    ''' Asks the poll loop (STEUERFUNKTION.UsbPolling) to send BTModeFlagCommand to the device again; the
     ''' loop clears the request after one attempt.
     ''' </summary>
     Public Sub SetBTModeFlag()

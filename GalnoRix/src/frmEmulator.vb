@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Virtual interface: while it is open (EmulatorMode, set by MDIMain before Show), the speed
-''' sensors 1 and 2 read the tachometer values entered here (STEUERFUNKTION.9), and a channel whose
+''' sensors 1 and 2 read the tachometer values entered here (STEUERFUNKTION.Speed), and a channel whose
 ''' virtual caliper has a value shows it in mm (VirtualCaliper, VCConnected; an empty field is a
 ''' caliper not connected).
 ''' </summary>

@@ -3,7 +3,7 @@ Imports System.Linq
 Imports System.Windows.Forms
 Imports LED7SegmentWU
 
-' The seven-segment display control: how the texts that STEUERFUNKTION.5 and Mach3 send are laid
+' The seven-segment display control: how the texts that STEUERFUNKTION.ValueUpdate and Mach3 send are laid
 ' out in its places, and what it draws.
 Public Class LED7SegmentTests
 
@@ -19,7 +19,7 @@ Public Class LED7SegmentTests
 
     <Fact>
     Public Sub Dollar_zeichnet_die_genannten_Segmente()
-        ' Degrees, minutes and seconds marks as STEUERFUNKTION.5 replaces them.
+        ' Degrees, minutes and seconds marks as STEUERFUNKTION.ValueUpdate replaces them.
         Assert.Equal({"", "bc", "abfg", "abcdg", "abcdef", "f", "bf"},
                      LED7Segment.Segmente("1$abfgxxxx30$fxxxxxxx$bfxxxxxx", 7))
     End Sub

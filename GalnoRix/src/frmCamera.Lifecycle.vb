@@ -35,7 +35,7 @@ Partial Public Class frmCamera
     Private VideoScaleLength, DistanceLength, AngleGamma As Double
 #End Region
 
-    'Beim Laden die Ereignisse der Menüs und Bedienelemente (frmCamera.4/.5) einmal verbinden,
+    'Beim Laden die Ereignisse der Menüs und Bedienelemente (frmCamera.Joystick, frmCamera.MeasureTools) einmal verbinden,
     'dann die Texte und die gespeicherten Einstellungen zeigen
     Private Sub frmCamera_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         AddHandler mnuRotate.Click, AddressOf mnuRotate_Click

@@ -87,7 +87,7 @@ Partial Public Class frmWiFiSettings
 
 #Region "Module queries"
     Private Function WifiWaitingLoop(ByRef RequestFlag As Boolean, ByVal Timeout_ms As Integer) As Boolean
-        ' The poll loop (STEUERFUNKTION.3) clears the flag once the device has answered.
+        ' The poll loop (STEUERFUNKTION.UsbPolling) clears the flag once the device has answered.
         Dim InTime As Long = Now.Ticks
         WaitingLoopIsBusy = True
         While RequestFlag

@@ -1,7 +1,7 @@
 Partial Friend Class frmSystemstatus
     Inherits System.Windows.Forms.Form
 
-    'Dispose-Flag (frmSystemstatus.2, Dispose)
+    'Dispose-Flag (frmSystemstatus.Construction, Dispose)
     Private d As Boolean
 
     ''' <summary>

@@ -1,4 +1,0 @@
-Partial Class frmIOOutputControl
-    Inherits System.Windows.Forms.Form
-
-End Class
