@@ -35,7 +35,7 @@ Partial Class MDIMain
             Exit Function
         End If
         ' The version is compared as a whole number: 2.71 and above show the menus, 2.70 and below hide them.
-        If CInt(FirmwareVersionMSB) * 100 + CInt(FirmwareVersionLSB) > 270 Then
+        If FirmwareVersionMSB * 100 + FirmwareVersionLSB > 270 Then
             Me.mnuWiFi.Visible = True
             Me.mnuWiFiSettings.Visible = True
             Me.mnuWifiDisableUSB.Visible = True
