@@ -333,12 +333,12 @@ Module ComPort
 			Dim iLastIndexPlusString As Integer = LastIndexOf(rcvQArray, GetComPortByteArray(strPlusString, frmComPortStartByteType))
 			Dim iLastIndexMinusString As Integer = LastIndexOf(rcvQArray, GetComPortByteArray(strMinusString, frmComPortStartByteType))
 			Dim LastStartStringLenght As Integer = frmComPortStartByteString.Length
-			If iLastIndexPlusString > -1 And iLastIndexPlusString = iLastIndexStartBytes Then LastStartStringLenght = strPlusString.Length
-			If iLastIndexMinusString > -1 And iLastIndexMinusString = iLastIndexStartBytes Then LastStartStringLenght = strMinusString.Length
 			' A sign marker counts only if it begins where the last start marker begins. Otherwise
 			' it belongs to an older package.
 			If iLastIndexPlusString <> iLastIndexStartBytes Then iLastIndexPlusString = -1
 			If iLastIndexMinusString <> iLastIndexStartBytes Then iLastIndexMinusString = -1
+			If iLastIndexPlusString > -1 Then LastStartStringLenght = strPlusString.Length
+			If iLastIndexMinusString > -1 Then LastStartStringLenght = strMinusString.Length
 			If frmComPortPlusByteString <> "None" And frmComPortPlusByteString <> String.Empty Then
 				If iLastIndexPlusString > -1 Then
 					PlusMinus = "+"

@@ -100,17 +100,14 @@ Partial Public Class frmCamera
                 GrabberThread.Dispose()
 
                 w32.DisposeConnection()
-
-                lblCameraConnected.Image = CameraOffBMP
-
-                mnuStartCamera.Enabled = True
-                mnuStopCamera.Enabled = False
             Catch
                 w32.DisposeConnection()
-                lblCameraConnected.Image = CameraOffBMP
-                mnuStartCamera.Enabled = True
-                mnuStopCamera.Enabled = False
             End Try
+
+            lblCameraConnected.Image = CameraOffBMP
+
+            mnuStartCamera.Enabled = True
+            mnuStopCamera.Enabled = False
         End If
 
     End Sub
