@@ -7,30 +7,30 @@ Imports System.Runtime.InteropServices
 ''' </summary>
 Public Class clsMemMap
     Private Declare Function CreateFileMapping Lib "kernel32" Alias "CreateFileMappingA" _
-       (ByVal hFile As Int32, ByVal lpFileMappigAttributes As IntPtr, ByVal flProtect As Integer, _
-        ByVal dwMaximumSizeHigh As Integer, ByVal dwMaximumSizeLow As Integer, ByVal lpName As String) As Int32
+       (ByVal hFile As IntPtr, ByVal lpFileMappigAttributes As IntPtr, ByVal flProtect As Integer, _
+        ByVal dwMaximumSizeHigh As Integer, ByVal dwMaximumSizeLow As Integer, ByVal lpName As String) As IntPtr
 
-    Private Declare Function MapViewOfFile Lib "kernel32" (ByVal hFileMappingObject As Int32, ByVal dwDesiredAccess As Int32, ByVal dwFileOffsetHigh As Int32, ByVal dwFileOffsetLow As Int32, ByVal dwNumberOfBytesToMap As Int32) As Int32
+    Private Declare Function MapViewOfFile Lib "kernel32" (ByVal hFileMappingObject As IntPtr, ByVal dwDesiredAccess As Int32, ByVal dwFileOffsetHigh As Int32, ByVal dwFileOffsetLow As Int32, ByVal dwNumberOfBytesToMap As IntPtr) As IntPtr
 
 #Region "映射函数声明"
-    Private Declare Function unMapViewOfFile Lib "kernel32" Alias "UnmapViewOfFile" (ByVal Address As Int32) As Int32
+    Private Declare Function unMapViewOfFile Lib "kernel32" Alias "UnmapViewOfFile" (ByVal Address As IntPtr) As Int32
     Private Declare Function OpenFileMapping Lib "kernel32" Alias "OpenFileMappingA" _
-    (ByVal dwDesiredAccess As Int32, ByVal bInheritHandle As Int32, ByVal lpName As String) As Int32
+    (ByVal dwDesiredAccess As Int32, ByVal bInheritHandle As Int32, ByVal lpName As String) As IntPtr
 #End Region
 
 #Region "错误函数声明"
     Const ERROR_ALREADY_EXISTS As Integer = 183
     Private Declare Function GetLastError Lib "kernel32" () As Int32
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Int32) As Int32
+    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As IntPtr) As Int32
 #End Region
 
 #Region "同步函数声明"
     Private Declare Function CreateMutex Lib "kernel32" Alias "CreateMutexA" _
-    (ByVal lpMutexAttributes As IntPtr, ByVal bInitialOwner As Int32, ByVal lpName As String) As Int32
-    Private Declare Function ReleaseMutex Lib "kernel32" (ByVal hMutex As Int32) As Int32
-    Private Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As Int32, ByVal dwMilliseconds As Int32) As Int32
-    Private Declare Function InterlockedExchange Lib "kernel32" (ByVal Target As Int32, ByVal Value As Int32) As Int32
-    Private Declare Function InterlockedCompareExchange Lib "kernel32" (ByVal Target As Int32, ByVal Value As Int32, ByVal Comperand As Int32) As Int32
+    (ByVal lpMutexAttributes As IntPtr, ByVal bInitialOwner As Int32, ByVal lpName As String) As IntPtr
+    Private Declare Function ReleaseMutex Lib "kernel32" (ByVal hMutex As IntPtr) As Int32
+    Private Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As IntPtr, ByVal dwMilliseconds As Int32) As Int32
+    Private Declare Function InterlockedExchange Lib "kernel32" (ByVal Target As IntPtr, ByVal Value As Int32) As Int32
+    Private Declare Function InterlockedCompareExchange Lib "kernel32" (ByVal Target As IntPtr, ByVal Value As Int32, ByVal Comperand As Int32) As Int32
     Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
 #End Region
 
@@ -84,8 +84,8 @@ Public Class clsMemMap
 #End Region
 
     Public ReadOnly mapName As String
-    Private mapHandle As Int32
-    Public ReadOnly mapAddress As Int32
+    Private mapHandle As IntPtr
+    Public ReadOnly mapAddress As IntPtr
     Private mapPointer As IntPtr
     Private PID As Integer
     Public ReadOnly mapSize As Int32
@@ -115,7 +115,7 @@ Public Class clsMemMap
         ' GB.
         mapHandle = CreateFileMapping(-1, IntPtr.Zero, PAGE_READWRITE, 0, Size, temp)
 
-        If mapHandle = 0 Then
+        If mapHandle = IntPtr.Zero Then
             Throw New Exception("FileMapping:" & Name & " error:" & GetLastError.ToString)
         End If
 
@@ -129,14 +129,14 @@ Public Class clsMemMap
         mapName = Name
 
         ' A byte count of 0 maps the whole block, starting at offset 0.
-        mapAddress = MapViewOfFile(mapHandle, SECTION_MAP_WRITE, 0, 0, 0)
-        If mapAddress = 0 Then
+        mapAddress = MapViewOfFile(mapHandle, SECTION_MAP_WRITE, 0, 0, IntPtr.Zero)
+        If mapAddress = IntPtr.Zero Then
             ' Close the mapping handle before throwing, so a failed constructor does not leave it
             ' open.
             CloseHandle(mapHandle)
             Throw New Exception("MapViewOfFile error:" & GetLastError.ToString)
         End If
-        mapPointer = New IntPtr(mapAddress)
+        mapPointer = mapAddress
     End Sub
 
     Public Sub close()
@@ -191,11 +191,11 @@ Public Class clsMemMap
         writeInt32(offset, 0)
     End Sub
 
-    Public Property memAddress() As Int32
+    Public Property memAddress() As IntPtr
         Get
             Return mapAddress
         End Get
-        Set(ByVal Value As Int32)
+        Set(ByVal Value As IntPtr)
 
         End Set
     End Property
@@ -236,7 +236,7 @@ Public Class clsMemMap
     ''' </summary>
     Public Sub writeStringAuto(ByVal offset As Int32, ByVal value As String)
         writeInt32(offset, value.Length)
-        Marshal.Copy(value.ToCharArray(), 0, New IntPtr(mapAddress + offset + 4), value.Length)
+        Marshal.Copy(value.ToCharArray(), 0, mapAddress + offset + 4, value.Length)
     End Sub
 
     ''' <summary>
@@ -244,11 +244,11 @@ Public Class clsMemMap
     ''' character count.
     ''' </summary>
     Public Sub writeString(ByVal offset As Int32, ByVal value As String)
-        Marshal.Copy(value.ToCharArray(), 0, New IntPtr(mapAddress + offset), value.Length)
+        Marshal.Copy(value.ToCharArray(), 0, mapAddress + offset, value.Length)
     End Sub
 
     Public Function readString(ByVal offset As Int32, ByVal size As Int32) As String
-        Return Marshal.PtrToStringAuto(New IntPtr(mapAddress + offset), size)
+        Return Marshal.PtrToStringAuto(mapAddress + offset, size)
     End Function
 
     ''' <summary>
@@ -256,20 +256,20 @@ Public Class clsMemMap
     ''' </summary>
     Public Function readStringAuto(ByVal offset As Int32) As String
         Dim size As Int32 = readInt32(offset)
-        Return Marshal.PtrToStringAuto(New IntPtr(mapAddress + offset + 4), size)
+        Return Marshal.PtrToStringAuto(mapAddress + offset + 4, size)
     End Function
 
     ''' <summary>
     ''' Writes intArray.Length values of 4 bytes each, with no count stored.
     ''' </summary>
     Public Sub writeIntArray(ByVal offset As Int32, ByVal intArray As Int32())
-        Marshal.Copy(intArray, 0, New IntPtr(mapAddress + offset), intArray.Length)
+        Marshal.Copy(intArray, 0, mapAddress + offset, intArray.Length)
     End Sub
 
     Public Function readIntArray(ByVal offset As Int32, ByVal size As Int32) As Int32()
         Dim tmp(size - 1) As Int32
 
-        Marshal.Copy(New IntPtr(mapAddress + offset), tmp, 0, size)
+        Marshal.Copy(mapAddress + offset, tmp, 0, size)
 
         Return tmp
     End Function

@@ -1,11 +1,12 @@
 /* Stand-in for the Windows library kernel32, for Mono on Linux (see README.md).
  * Only the named file mapping that clsMemMap.vb calls: CreateFileMappingA, MapViewOfFile,
  * UnmapViewOfFile, CloseHandle and GetLastError. A mapping is a POSIX shared memory object, so
- * another process can open the same name; views are mapped below 2 GB (MAP_32BIT), because
- * clsMemMap keeps the address in an Int32. Mono loads it as libkernel32.so beside the program. */
+ * another process can open the same name. Handles and view addresses are pointer-sized, as in the
+ * 64-bit library. Mono loads it as libkernel32.so beside the program. */
 #define _GNU_SOURCE
 #include <errno.h>
 #include <fcntl.h>
+#include <stdint.h>
 #include <stdio.h>
 #include <string.h>
 #include <sys/mman.h>
@@ -22,7 +23,7 @@ static struct { void *addr; size_t size; } views[MAX_HANDLES];
 
 int GetLastError(void) { return last_error; }
 
-int CreateFileMappingA(int hFile, void *attributes, int protect, int sizeHigh, int sizeLow, const char *name)
+intptr_t CreateFileMappingA(intptr_t hFile, void *attributes, int protect, int sizeHigh, int sizeLow, const char *name)
 {
     char shmName[256] = "/";
     int i, fd, created = 1;
@@ -48,27 +49,27 @@ int CreateFileMappingA(int hFile, void *attributes, int protect, int sizeHigh, i
     return 0;
 }
 
-int MapViewOfFile(int handle, int access, int offsetHigh, int offsetLow, int bytes)
+void *MapViewOfFile(intptr_t handle, int access, int offsetHigh, int offsetLow, size_t bytes)
 {
     int i;
     void *addr;
     size_t size;
     (void)access; (void)offsetHigh;
     if (handle <= 0 || handle >= MAX_HANDLES || handles[handle].fd == 0) { last_error = 6; return 0; }
-    size = bytes ? (size_t)(unsigned)bytes : handles[handle].size - (size_t)(unsigned)offsetLow;
-    addr = mmap(NULL, size, PROT_READ | PROT_WRITE, MAP_SHARED | MAP_32BIT, handles[handle].fd - 1, offsetLow);
+    size = bytes ? bytes : handles[handle].size - (size_t)(unsigned)offsetLow;
+    addr = mmap(NULL, size, PROT_READ | PROT_WRITE, MAP_SHARED, handles[handle].fd - 1, offsetLow);
     if (addr == MAP_FAILED) { last_error = 8; return 0; }
     for (i = 0; i < MAX_HANDLES; i++)
         if (views[i].addr == NULL) { views[i].addr = addr; views[i].size = size; break; }
     last_error = 0;
-    return (int)(long)addr;
+    return addr;
 }
 
-int UnmapViewOfFile(int address)
+int UnmapViewOfFile(void *address)
 {
     int i;
     for (i = 0; i < MAX_HANDLES; i++)
-        if (views[i].addr != NULL && (int)(long)views[i].addr == address) {
+        if (views[i].addr != NULL && views[i].addr == address) {
             munmap(views[i].addr, views[i].size);
             views[i].addr = NULL;
             return 1;
@@ -77,7 +78,7 @@ int UnmapViewOfFile(int address)
     return 0;
 }
 
-int CloseHandle(int handle)
+int CloseHandle(intptr_t handle)
 {
     if (handle <= 0 || handle >= MAX_HANDLES || handles[handle].fd == 0) { last_error = 6; return 0; }
     close(handles[handle].fd - 1);

@@ -144,7 +144,7 @@ Public Class StartTests
         Dim Mach3Sicht As New clsMemMap("GalnoRixKanal1", 256)
         Assert.False(Mach3Sicht.IsNew)
         ' The layout of writeStringAuto: the character count, then UTF-16 characters.
-        Assert.Equal("12.34 mm", Runtime.InteropServices.Marshal.PtrToStringUni(New IntPtr(Mach3Sicht.mapAddress + 4), Mach3Sicht.readInt32(0)))
+        Assert.Equal("12.34 mm", Runtime.InteropServices.Marshal.PtrToStringUni(Mach3Sicht.mapAddress + 4, Mach3Sicht.readInt32(0)))
         Mach3Sicht.close()
         P.Geraetedatei("1 A -7.5 mm")
         Assert.Equal("-7.50 mm", P.Programm.Anzeige("-7.50 mm"))
