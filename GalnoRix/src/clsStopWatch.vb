@@ -45,7 +45,7 @@ Class clsStopWatch
     ''' <summary>
     ''' Splits an interval into hours, minutes, seconds and milliseconds.
     ''' </summary>
-    Public Sub IntervalParts(Optional ByRef MilliSeconds As Integer = Nothing, Optional ByRef Seconds As Integer = Nothing, Optional ByRef Minutes As Integer = Nothing, Optional ByRef Hours As Integer = Nothing, Optional ByVal ThisInterval As Integer = Nothing)
+    Public Sub IntervalParts(Optional ByRef MilliSeconds As Integer? = Nothing, Optional ByRef Seconds As Integer? = Nothing, Optional ByRef Minutes As Integer? = Nothing, Optional ByRef Hours As Integer? = Nothing, Optional ByVal ThisInterval As Integer = Nothing)
         Dim i As Integer
         ' A ThisInterval of 0 means the last measured interval is used; a negative value is taken
         ' as its absolute value.
